@@ -398,7 +398,7 @@ Module Module1
             Loop
             FileClose(FileNum)
             Event_sw = 0
-            dt_ttl = kaisuu - 1
+            dt_ttl = kaisuu
             ReDim Preserve dt_date(kaisuu)
             ReDim Preserve dt_meigara(kaisuu)
             ReDim Preserve dt_kubun(kaisuu)

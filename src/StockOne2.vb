@@ -774,9 +774,9 @@ jump1:
         ListBox2.Items.Clear()
         For index = 0 To Form1.ListBox4.Items.Count - 1
             Dim sp() As String
-            ' Form1.ListBox4 entries are space-separated, and the first two fields become code and
+            ' Form1.ListBox4 entries are tab-separated, and the first two fields become code and
             ' name.
-            sp = Split(Form1.ListBox4.Items(index), " ")
+            sp = Split(Form1.ListBox4.Items(index), vbTab)
             ListBox2.Items.Add(sp(0) & vbTab & sp(1))
         Next
     End Sub

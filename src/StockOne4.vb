@@ -1,0 +1,3 @@
+Public Class StockOne4
+
+End Class
