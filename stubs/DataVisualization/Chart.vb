@@ -186,41 +186,28 @@ Public Class Chart
         Return New Rectangle(55, top, Math.Max(1, Width - 110), Math.Max(1, Height - top - 30))
     End Function
 
-    ' X by numeric value when some point has a numeric X and no label (a scatter), else by index.
-    Private Function NumericX() As Boolean
+    ' X by numeric value when some point has a numeric X and no label (a scatter), else by index
+    ' in slots as wide as the longest series allows. Measured before each paint and hit test.
+    Private numericX As Boolean
+    Private minX, maxX As Double
+    Private slots As Integer
+
+    Private Sub MeasureX()
+        numericX = False : slots = 1
+        minX = Double.MaxValue : maxX = Double.MinValue
         For Each s As Series In Series
+            slots = Math.Max(slots, s.Points.Count)
             For Each p As DataPoint In s.Points
-                If p.AxisLabel Is Nothing AndAlso p.XValue <> 0 Then Return True
+                If p.AxisLabel Is Nothing AndAlso p.XValue <> 0 Then numericX = True
+                minX = Math.Min(minX, p.XValue) : maxX = Math.Max(maxX, p.XValue)
             Next
         Next
-        Return False
-    End Function
-
-    Private Function SlotCount() As Integer
-        Dim n As Integer = 1
-        For Each s As Series In Series
-            n = Math.Max(n, s.Points.Count)
-        Next
-        Return n
-    End Function
-
-    Private Sub XRange(ByRef min As Double, ByRef max As Double)
-        min = Double.MaxValue : max = Double.MinValue
-        For Each s As Series In Series
-            For Each p As DataPoint In s.Points
-                min = Math.Min(min, p.XValue) : max = Math.Max(max, p.XValue)
-            Next
-        Next
-        If max <= min Then max = min + 1
+        If maxX <= minX Then maxX = minX + 1
     End Sub
 
     Private Function PointX(ByVal s As Series, ByVal i As Integer, ByVal area As Rectangle) As Single
-        If NumericX() Then
-            Dim min, max As Double
-            XRange(min, max)
-            Return CSng(area.Left + 6 + (s.Points(i).XValue - min) / (max - min) * (area.Width - 12))
-        End If
-        Return CSng(area.Left + (i + 0.5) * area.Width / SlotCount())
+        If numericX Then Return CSng(area.Left + 6 + (s.Points(i).XValue - minX) / (maxX - minX) * (area.Width - 12))
+        Return CSng(area.Left + (i + 0.5) * area.Width / slots)
     End Function
 
     ' The Y range of a series: its axis's Minimum/Maximum where set, else the data of the series
@@ -251,12 +238,10 @@ Public Class Chart
     End Function
 
     ' The rectangle a point occupies on screen, used both to draw it and to hit-test it.
-    Private Function PointBounds(ByVal s As Series, ByVal i As Integer, ByVal area As Rectangle) As RectangleF
+    Private Function PointBounds(ByVal s As Series, ByVal i As Integer, ByVal area As Rectangle, ByVal min As Double, ByVal max As Double) As RectangleF
         Dim p As DataPoint = s.Points(i)
-        Dim min, max As Double
-        YRange(s, min, max)
         Dim x As Single = PointX(s, i, area)
-        Dim half As Single = Math.Max(2.0F, CSng(area.Width / SlotCount() * 0.35))
+        Dim half As Single = Math.Max(2.0F, CSng(area.Width / slots * 0.35))
         Select Case s.ChartType
             Case SeriesChartType.Candlestick
                 Dim yHigh As Single = ToY(p.YValues.Max(), min, max, area)
@@ -283,19 +268,22 @@ Public Class Chart
             ty += Font.Height + 4
         Next
         Dim area As Rectangle = PlotArea()
+        MeasureX()
         g.DrawRectangle(Pens.Gray, area)
         g.SetClip(area)
         For Each s As Series In Series
+            Dim min, max As Double
+            YRange(s, min, max)
             Dim previous As PointF = PointF.Empty
             Dim havePrevious As Boolean = False
             Using pen As New Pen(s.Color), brush As New SolidBrush(s.Color)
                 For i As Integer = 0 To s.Points.Count - 1
                     Dim p As DataPoint = s.Points(i)
                     If p.IsEmpty Then havePrevious = False : Continue For
-                    Dim r As RectangleF = PointBounds(s, i, area)
+                    Dim r As RectangleF = PointBounds(s, i, area, min, max)
                     Select Case s.ChartType
                         Case SeriesChartType.Candlestick
-                            DrawCandle(g, s, p, r, area)
+                            DrawCandle(g, s, p, r, area, min, max)
                         Case SeriesChartType.Column
                             g.FillRectangle(brush, r)
                         Case SeriesChartType.Line
@@ -313,10 +301,8 @@ Public Class Chart
 
     ' Y values are high, low, open, close: a high-low line and an open-close box, filled when
     ' the close is below the open.
-    Private Sub DrawCandle(ByVal g As Graphics, ByVal s As Series, ByVal p As DataPoint, ByVal r As RectangleF, ByVal area As Rectangle)
+    Private Sub DrawCandle(ByVal g As Graphics, ByVal s As Series, ByVal p As DataPoint, ByVal r As RectangleF, ByVal area As Rectangle, ByVal min As Double, ByVal max As Double)
         If p.YValues.Length < 4 Then Exit Sub
-        Dim min, max As Double
-        YRange(s, min, max)
         Dim x As Single = r.X + r.Width / 2
         Dim yOpen As Single = ToY(p.YValues(2), min, max, area)
         Dim yClose As Single = ToY(p.YValues(3), min, max, area)
@@ -338,11 +324,14 @@ Public Class Chart
         Dim area As Rectangle = PlotArea()
         Dim result As New HitTestResult
         If Not area.Contains(x, y) Then Return result
+        MeasureX()
         For k As Integer = Series.Count - 1 To 0 Step -1
             Dim s As Series = Series(k)
+            Dim min, max As Double
+            YRange(s, min, max)
             For i As Integer = 0 To s.Points.Count - 1
                 If s.Points(i).IsEmpty Then Continue For
-                Dim r As RectangleF = PointBounds(s, i, area)
+                Dim r As RectangleF = PointBounds(s, i, area, min, max)
                 r.Inflate(1, 1)
                 If r.Contains(x, y) Then
                     result.ChartElementType = ChartElementType.DataPoint

@@ -7,15 +7,15 @@ Imports System.Threading
 
 ' Runs the program inside a test on a thread of its own: a fresh working folder holding the test's
 ' data files, Form1 made and shown through My.Forms as the program's start does it, and every
-' modal box answered (file dialogs from Files, message boxes from Answers or their first button)
+' modal box answered (file dialogs from Files, message boxes from BoxAnswers, else OK or Yes)
 ' so that none hangs the run.
 Public Class ProgramRun
     Public Shared ReadOnly ShiftJis As Encoding = Encoding.GetEncoding(932)
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "stock1-" & Guid.NewGuid().ToString("N"))
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Files As New Queue(Of String)
-    Public ReadOnly Answers As New Queue(Of DialogResult)
-    Private ReadOnly answered As New HashSet(Of Form)
+    Public ReadOnly BoxAnswers As New Queue(Of DialogResult)
+    Private ReadOnly answers As New Dictionary(Of Form, DialogResult)
     Private WithEvents watcher As New System.Windows.Forms.Timer With {.Interval = 30}
 
     ' Four codes over 30 weekdays from 2024/01/04. Day i of code k opens at base + 10 i and closes
@@ -25,10 +25,10 @@ Public Class ProgramRun
         Return "1001,""日経平均""" & vbCrLf & "7203,""トヨタ自動車""" & vbCrLf & "6758,""ソニー""" & vbCrLf & "9984,""ソフトバンク""" & vbCrLf
     End Function
 
-    Public Shared Function Dates() As List(Of String)
+    Public Shared Function Dates(Optional count As Integer = 30) As List(Of String)
         Dim result As New List(Of String)
         Dim d As New Date(2024, 1, 4)
-        While result.Count < 30
+        While result.Count < count
             If d.DayOfWeek <> DayOfWeek.Saturday AndAlso d.DayOfWeek <> DayOfWeek.Sunday Then result.Add(d.ToString("yyyy/MM/dd"))
             d = d.AddDays(1)
         End While
@@ -42,7 +42,7 @@ Public Class ProgramRun
 
     Public Shared Function MasterLine(code As Integer, day As Integer) As String
         Dim open As Integer = 1000 * (Array.IndexOf({1001, 7203, 6758, 9984}, code) + 1) + 10 * day
-        Return String.Join(",", Dates()(day - 1), code, 1, open, open + 20, open - 20, ClosePrice(code, day), 1000 * day)
+        Return String.Join(",", Dates(day)(day - 1), code, 1, open, open + 20, open - 20, ClosePrice(code, day), 1000 * day)
     End Function
 
     Public Shared Function Master(Optional days As Integer = 30) As String
@@ -55,10 +55,27 @@ Public Class ProgramRun
         Return sb.ToString()
     End Function
 
+    ' Mono's X11 driver answers clipboard requests on the thread that first used it, so every run
+    ' goes to one long-lived thread.
+    Private Shared ReadOnly work As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private Shared ReadOnly uiThread As Thread = StartUiThread()
+
+    Private Shared Function StartUiThread() As Thread
+        Dim t As New Thread(Sub()
+                                For Each job In work.GetConsumingEnumerable()
+                                    job()
+                                Next
+                            End Sub) With {.IsBackground = True}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
     ' Runs body against a started program whose folder holds the given files (name, text pairs).
     Public Shared Sub Start(body As Action(Of ProgramRun), ParamArray files() As String)
         Dim failure As Exception = Nothing
-        Dim t As New Thread(
+        Dim done As New ManualResetEventSlim
+        work.Add(
             Sub()
                 Dim run As New ProgramRun
                 Try
@@ -79,11 +96,10 @@ Public Class ProgramRun
                         f.Dispose()
                     Next
                     run.watcher.Stop()
+                    done.Set()
                 End Try
             End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        If Not t.Join(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("the program did not finish")
+        If Not done.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("the program did not finish")
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
@@ -113,6 +129,17 @@ Public Class ProgramRun
     Public Function Read(name As String) As String
         Return File.ReadAllText(Path.Combine(Folder, name), ShiftJis)
     End Function
+
+    Public Function Lines(name As String) As String()
+        Return File.ReadAllLines(Path.Combine(Folder, name), ShiftJis)
+    End Function
+
+    ' Holds the Ctrl key down (or lets it go) in the keyboard state Mono's X11 driver keeps.
+    Public Shared Sub HoldCtrl(down As Boolean)
+        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim keyboard As Object = x11.GetField("Keyboard", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        CType(Field(keyboard, "key_state_table"), Byte())(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
+    End Sub
 
     ' Raises an event through the control's own On<Event> method, as a user's action would.
     Public Shared Sub Raise(target As Object, eventName As String, e As EventArgs)
@@ -160,26 +187,29 @@ Public Class ProgramRun
         Return Nothing
     End Function
 
+    ' A modal form is answered once it runs its loop, and again on each tick until it has closed.
     Private Sub Answer(sender As Object, e As EventArgs) Handles watcher.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If answered.Contains(f) Then Continue For
+            If Not f.Modal Then Continue For
             Select Case f.GetType().Name
                 Case "MessageBoxForm"
-                    answered.Add(f)
-                    Messages.Add(CStr(Field(f, "msgbox_text")))
-                    Dim buttons As Button() = CType(Field(f, "buttons"), Button())
-                    f.DialogResult = If(Answers.Count > 0, Answers.Dequeue(),
-                                        If(buttons Is Nothing OrElse buttons(0) Is Nothing, DialogResult.OK, buttons(0).DialogResult))
-                Case "DialogForm"
-                    answered.Add(f)
-                    Dim name As String = If(Files.Count > 0, Files.Dequeue(), Nothing)
-                    If name Is Nothing Then
-                        f.DialogResult = DialogResult.Cancel
-                    Else
-                        Dim dialog As Object = Field(f, "owner")
-                        CType(Field(dialog, "fileNameComboBox"), ComboBox).Text = Path.Combine(Folder, name)
-                        CType(Field(dialog, "openSaveButton"), Button).PerformClick()
+                    If Not answers.ContainsKey(f) Then
+                        Messages.Add(CStr(Field(f, "msgbox_text")))
+                        answers(f) = If(BoxAnswers.Count > 0, BoxAnswers.Dequeue(),
+                                        If(Field(f, "msgbox_buttons").ToString().StartsWith("Yes"), DialogResult.Yes, DialogResult.OK))
                     End If
+                    f.DialogResult = answers(f)
+                Case "DialogForm"
+                    If Not answers.ContainsKey(f) Then
+                        Dim name As String = If(Files.Count > 0, Files.Dequeue(), Nothing)
+                        answers(f) = If(name Is Nothing, DialogResult.Cancel, DialogResult.OK)
+                        If name IsNot Nothing Then
+                            Dim dialog As Object = Field(f, "owner")
+                            GetType(FileDialog).GetField("fileNames", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dialog, {Path.Combine(Folder, name)})
+                            GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dialog, True)
+                        End If
+                    End If
+                    f.DialogResult = answers(f)
             End Select
         Next
     End Sub
