@@ -201,24 +201,12 @@ Public Class Form1Tests
               End Sub)
     End Sub
 
-    ' Finds the screen point where the chart draws point index of the named series.
-    Private Shared Function PointAt(chart As Chart, name As String, index As Integer) As Drawing.Point
-        For x As Integer = 0 To chart.Width - 1
-            For y As Integer = 0 To chart.Height - 1 Step 3
-                Dim hit = chart.HitTest(x, y)
-                If hit.Series IsNot Nothing AndAlso hit.Series.Name = name AndAlso hit.PointIndex = index Then Return New Drawing.Point(x, y)
-            Next
-        Next
-        Throw New InvalidOperationException("point not drawn")
-    End Function
-
     <Fact>
     Public Sub ClickingTheChartSelectsThatDate()
         Start(Sub(run)
                   Dim f = run.Form1
                   run.SelectCode("7203")
-                  Dim p = PointAt(f.Chart1, "ローソク", 4)
-                  ProgramRun.Raise(f.Chart1, "MouseClick", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+                  ProgramRun.ClickPoint(f.Chart1, "ローソク", 4)
                   Assert.Equal("2024/01/10", Clipboard.GetText())
                   Assert.Equal("2024/01/10", f.ListView3.SelectedItems(0).SubItems(1).Text)
                   Assert.Equal("No. of Items  Up:2  Down:1  Same:1", f.Label16.Text)

@@ -173,6 +173,22 @@ Public Class ProgramRun
         Click(list)
     End Sub
 
+    ' Finds where the chart draws point index of the named series, and clicks there.
+    Public Shared Function PointAt(chart As System.Windows.Forms.DataVisualization.Charting.Chart, name As String, index As Integer) As Drawing.Point
+        For x As Integer = 0 To chart.Width - 1
+            For y As Integer = 0 To chart.Height - 1 Step 3
+                Dim hit = chart.HitTest(x, y)
+                If hit.Series IsNot Nothing AndAlso hit.Series.Name = name AndAlso hit.PointIndex = index Then Return New Drawing.Point(x, y)
+            Next
+        Next
+        Throw New InvalidOperationException("point not drawn")
+    End Function
+
+    Public Shared Sub ClickPoint(chart As System.Windows.Forms.DataVisualization.Charting.Chart, name As String, index As Integer)
+        Dim p = PointAt(chart, name, index)
+        Raise(chart, "MouseClick", New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+    End Sub
+
     Public Shared Function Rows(view As ListView) As List(Of String())
         Return view.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()).ToList()
     End Function
