@@ -48,7 +48,7 @@ Public Class ProgramRun
     Public Shared Function Master(Optional days As Integer = 30) As String
         Dim sb As New StringBuilder
         For day As Integer = 1 To days
-            For Each code In {1001, 7203, 6758, 9984}
+            For Each code In {1001, 6758, 7203, 9984}
                 sb.Append(MasterLine(code, day)).Append(vbCrLf)
             Next
         Next
