@@ -462,6 +462,7 @@ Module Module1
         Catch ex As Exception
             MsgBox("Master File Read Error")
             FileClose(FileNum)
+            Event_sw = 0
             Form1.ProgressBar1.Visible = False
             SplashScreen1.ProgressBar1.Visible = False
             errorflag = False

@@ -20,6 +20,10 @@ Public Class Form1Tests
                 Assert.Equal("2024/02/15", f.ListView3.Items(0).SubItems(1).Text)
                 Assert.Equal(New Date(2024, 2, 15), f.DateTimePicker2.Value)
                 Assert.Equal(31, f.Chart1.Series.Single(Function(s) s.Name = "ローソク").Points.Count)
+                Assert.True(f.Timer1.Enabled)
+                Dim icon = f.Icon
+                ProgramRun.Raise(f.Timer1, "Tick", EventArgs.Empty)
+                Assert.NotSame(icon, f.Icon)
             End Sub, "StockMeigara.csv", ProgramRun.Meigara(), "StockMaster.csv", master)
     End Sub
 
@@ -295,6 +299,26 @@ Public Class Form1Tests
                   f.ListView2.Items(2).Selected = True
                   ProgramRun.Key(f.ListView2, Keys.Delete)
                   Assert.Equal({"売,2024/02/14,ソニー,6758,100,3500", "入,2024/02/14,入金,0001,1,50000"}, run.Lines("StockRecording.rec"))
+              End Sub)
+    End Sub
+
+    ' Records and follow entries the program wrote in Shift_JIS read back intact after a restart.
+    <Fact>
+    Public Sub RecordsAndFollowEntriesReadBackAfterARestart()
+        Start(Sub(run)
+                  Dim f = run.Form1
+                  run.SelectCode("7203")
+                  f.TextBox4.Text = "100"
+                  f.TextBox6.Text = "1000"
+                  f.Button7.PerformClick()
+                  ProgramRun.Raise(f.ListBox1, "DoubleClick", EventArgs.Empty)
+                  run.Restart()
+                  f = run.Form1
+                  Assert.Equal({"買", "2024/02/14", "トヨタ自動車", "7203", "      100", "    1,000", "130,000", "2,300"}, ProgramRun.Rows(f.ListView2).Single())
+                  Assert.Equal("Total P/L : 130,000", f.Label14.Text)
+                  f.Button8.PerformClick()
+                  Assert.Equal(1, f.ListView2.Items.Count)
+                  Assert.Equal({"7203" & vbTab & "トヨタ自動車"}, f.ListBox4.Items.Cast(Of String)())
               End Sub)
     End Sub
 

@@ -84,10 +84,8 @@ Public Class ProgramRun
                         run.Write(files(i), files(i + 1))
                     Next
                     Directory.SetCurrentDirectory(run.Folder)
-                    Reset()
                     run.watcher.Start()
-                    Stock1.My.MyProject.Forms.Form1.Show()
-                    Application.DoEvents()
+                    run.Restart()
                     body(run)
                 Catch ex As Exception
                     failure = ex
@@ -103,7 +101,17 @@ Public Class ProgramRun
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
-    ' The program keeps its data in Module1; each run starts from what a fresh process holds.
+    ' Closes every window and starts the program again in the same folder. The program keeps its
+    ' data in Module1, so that is set back to what a fresh process holds.
+    Public Sub Restart()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Reset()
+        Stock1.My.MyProject.Forms.Form1.Show()
+        Application.DoEvents()
+    End Sub
+
     Private Shared Sub Reset()
         Stock1.Module1.dt_ttl = 0
         Stock1.Module1.Event_sw = 0
