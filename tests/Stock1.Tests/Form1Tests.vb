@@ -71,6 +71,37 @@ Public Class Form1Tests
               End Sub, "StockRecording.rec", "買,2024/01/05,トヨタ自動車,7203,100,2000" & vbCrLf)
     End Sub
 
+    Private Shared Function Xdotool(ParamArray args() As String) As String
+        Dim info As New ProcessStartInfo("timeout", "30 xdotool " & String.Join(" ", args)) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(info)
+            Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
+
+    ' End ends the whole process, so the program runs as a process of its own, driven with xdotool:
+    ' click File, then the last item, End.
+    <Fact>
+    Public Sub EndEndsTheProgram()
+        Dim folder = Path.Combine(Path.GetTempPath(), "stock1-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "StockMeigara.csv"), ProgramRun.Meigara(), ProgramRun.ShiftJis)
+        Dim info As New ProcessStartInfo("mono", Chr(34) & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Stock1.exe") & Chr(34)) With {.WorkingDirectory = folder, .UseShellExecute = False}
+        Using program = Process.Start(info)
+            Dim window = Xdotool("search", "--sync", "--name", Chr(34) & "^Stock One Thousand$" & Chr(34)).Trim()
+            Threading.Thread.Sleep(3000)
+            Dim lines = Xdotool("getwindowgeometry", "--shell", window).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim geometry = lines.Select(Function(l) l.Split("="c)).ToDictionary(Function(kv) kv(0), Function(kv) CInt(kv(1)))
+            Xdotool("mousemove", CStr(geometry("X") + 20), CStr(geometry("Y") + 12), "click", "1")
+            Threading.Thread.Sleep(1000)
+            Xdotool("key", "Up", "Return")
+            Dim ended = program.WaitForExit(20000)
+            If Not ended Then program.Kill()
+            Assert.True(ended)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SelectingAStockShowsItsTableAndChart()
         Start(Sub(run)
