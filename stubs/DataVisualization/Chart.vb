@@ -25,16 +25,12 @@ End Enum
 Public Enum ChartDashStyle
     NotSet
     Dash
-    DashDot
-    DashDotDot
-    Dot
-    Solid
 End Enum
 
 Public Class Grid
     Public Property Enabled As Boolean = True
     Public Property Interval As Double
-    Public Property LineDashStyle As ChartDashStyle = ChartDashStyle.Solid
+    Public Property LineDashStyle As ChartDashStyle
 End Class
 
 Public Class Axis

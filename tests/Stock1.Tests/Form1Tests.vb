@@ -100,6 +100,7 @@ Public Class Form1Tests
             If Not ended Then program.Kill()
             Assert.True(ended)
         End Using
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>

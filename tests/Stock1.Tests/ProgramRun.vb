@@ -5,7 +5,7 @@ Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Runs the program inside a test on a thread of its own: a fresh working folder holding the test's
+' Runs the program inside a test: a fresh working folder holding the test's
 ' data files, Form1 made and shown through My.Forms as the program's start does it, and every
 ' modal box answered (file dialogs from Files, message boxes from BoxAnswers, else OK or Yes)
 ' so that none hangs the run.
@@ -20,7 +20,7 @@ Public Class ProgramRun
 
     ' Four codes over 30 weekdays from 2024/01/04. Day i of code k opens at base + 10 i and closes
     ' 5 higher, 5 lower or level as (i + k) Mod 3 gives, so each date has one up, one down, one same
-    ' among 7203, 6758 and 9984.
+    ' among 7203, 6758 and 9984, and 1001 moves as 9984 does. Rows of a date are in code order.
     Public Shared Function Meigara() As String
         Return "1001,""日経平均""" & vbCrLf & "7203,""トヨタ自動車""" & vbCrLf & "6758,""ソニー""" & vbCrLf & "9984,""ソフトバンク""" & vbCrLf
     End Function
@@ -94,6 +94,8 @@ Public Class ProgramRun
                         f.Dispose()
                     Next
                     run.watcher.Stop()
+                    Directory.SetCurrentDirectory(Path.GetTempPath())
+                    Directory.Delete(run.Folder, True)
                     done.Set()
                 End Try
             End Sub)
