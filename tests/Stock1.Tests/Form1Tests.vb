@@ -1,5 +1,3 @@
-Imports System.Windows.Forms.DataVisualization.Charting
-
 Public Class Form1Tests
     Private Shared ReadOnly Data As String() = {"StockMeigara.csv", ProgramRun.Meigara(), "StockMaster.csv", ProgramRun.Master()}
 

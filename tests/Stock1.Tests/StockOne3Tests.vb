@@ -1,4 +1,3 @@
-Imports System.Windows.Forms.DataVisualization.Charting
 Imports Stock1
 
 Public Class StockOne3Tests
