@@ -569,6 +569,7 @@ Module Module1
         Catch ex As Exception
             MsgBox("Master File Save Error")
             FileClose(FileNum)
+            Event_sw = 0
             Form1.ProgressBar1.Visible = False
             errorflag = False
 

@@ -59,8 +59,8 @@ Public Class RuleTests
             End Sub, "StockMeigara.csv", ProgramRun.Meigara(), "StockMaster.csv", ProgramRun.Master() & falling.ToString())
     End Sub
 
-    ' A bad stock list, master or daily file is reported, and a failed master read leaves the
-    ' program taking files again.
+    ' A bad stock list, master or daily file is reported, and a failed master read or save leaves
+    ' the program taking files again.
     <Fact>
     Public Sub BadFilesAreReported()
         ProgramRun.Start(
@@ -71,6 +71,9 @@ Public Class RuleTests
                 run.Files.Enqueue("bad.csv")
                 run.Form1.ReadMasterToolStripMenuItem.PerformClick()
                 Assert.Equal("Master File Read Error", run.Messages.Last())
+                run.Files.Enqueue(Path.Combine("missing", "m.csv"))
+                run.Form1.SaveMaster100ToolStripMenuItem.PerformClick()
+                Assert.Equal("Master File Save Error", run.Messages.Last())
                 ProgramRun.Drop(run.Form1.Chart1, Path.Combine(run.Folder, "bad.csv"))
                 Assert.Equal("日のデータ ファイル　エラー" & Path.Combine(run.Folder, "bad.csv"), run.Messages.Last())
             End Sub, "StockMeigara.csv", "7203 トヨタ" & vbCrLf)
