@@ -230,7 +230,7 @@ Public Class Chart
     End Sub
 
     Private Function ToY(ByVal v As Double, ByVal min As Double, ByVal max As Double, ByVal area As Rectangle) As Single
-        Return CSng(area.Bottom - (v - min) / (max - min) * area.Height)
+        Return CSng(area.Bottom - 6 - (v - min) / (max - min) * (area.Height - 12))
     End Function
 
     ' The rectangle a point occupies on screen, used both to draw it and to hit-test it.
