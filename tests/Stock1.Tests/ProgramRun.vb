@@ -90,9 +90,7 @@ Public Class ProgramRun
                 Catch ex As Exception
                     failure = ex
                 Finally
-                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        f.Dispose()
-                    Next
+                    CloseWindows()
                     run.watcher.Stop()
                     Directory.SetCurrentDirectory(Path.GetTempPath())
                     Directory.Delete(run.Folder, True)
@@ -106,12 +104,16 @@ Public Class ProgramRun
     ' Closes every window and starts the program again in the same folder. The program keeps its
     ' data in Module1, so that is set back to what a fresh process holds.
     Public Sub Restart()
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Dispose()
-        Next
+        CloseWindows()
         Reset()
         Stock1.My.MyProject.Forms.Form1.Show()
         Application.DoEvents()
+    End Sub
+
+    Private Shared Sub CloseWindows()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
     End Sub
 
     Private Shared Sub Reset()
@@ -177,10 +179,14 @@ Public Class ProgramRun
         Raise(target, "DragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
     End Sub
 
-    Public Sub SelectCode(code As String)
-        Dim list As ListBox = Form1.ListBox1
+    ' Selects the entry of the code in a stock list and clicks it.
+    Public Shared Sub Pick(list As ListBox, code As String)
         list.SelectedIndex = list.Items.Cast(Of String)().ToList().FindIndex(Function(s) s.StartsWith(code & vbTab))
         Click(list)
+    End Sub
+
+    Public Sub SelectCode(code As String)
+        Pick(Form1.ListBox1, code)
     End Sub
 
     ' Finds where the chart draws point index of the named series, and clicks there.

@@ -18,11 +18,6 @@ Public Class StockOne2Tests
         Return w.Chart1.Series.Single(Function(s) s.Name = name).Points
     End Function
 
-    Private Shared Sub Pick(list As ListBox, code As String)
-        list.SelectedIndex = list.Items.Cast(Of String)().ToList().FindIndex(Function(s) s.StartsWith(code & vbTab))
-        ProgramRun.Click(list)
-    End Sub
-
     <Fact>
     Public Sub OpensWithTheListAndTheSelectedStocksChart()
         Open(Sub(run, w)
@@ -72,7 +67,7 @@ Public Class StockOne2Tests
         Next
         Open(Sub(run, w)
                  w.Button2.PerformClick()
-                 Pick(w.ListBox2, "6758")
+                 ProgramRun.Pick(w.ListBox2, "6758")
                  Assert.Equal(30, w.ListView1.Items.Count)
                  Assert.Equal({"30", "2024/01/04", "6758", "3,010", "3,030", "2,990", "3,005"}, ProgramRun.Rows(w.ListView1).Last())
                  Assert.Equal(AxisType.Secondary, w.Chart1.Series.Single(Function(s) s.Name = "ローソク2").YAxisType)
@@ -99,8 +94,8 @@ Public Class StockOne2Tests
     Public Sub CorrelationAndBatchRun()
         Open(Sub(run, w)
                  w.Button2.PerformClick()
-                 Pick(w.ListBox1, "1001")
-                 Pick(w.ListBox2, "9984")
+                 ProgramRun.Pick(w.ListBox1, "1001")
+                 ProgramRun.Pick(w.ListBox2, "9984")
                  w.Button5.PerformClick()
                  Assert.Equal("相関　：  1.000", w.Label1.Text)
                  Assert.Equal("寄与率： 100.0%", w.Label2.Text)
@@ -121,7 +116,7 @@ Public Class StockOne2Tests
     Public Sub StatisticsOfOneStockBetweenTwoDates()
         Open(Sub(run, w)
                  w.Button2.PerformClick()
-                 Pick(w.ListBox2, "7203")
+                 ProgramRun.Pick(w.ListBox2, "7203")
                  Clipboard.SetText("2024/01/04")
                  w.Button3.PerformClick()
                  Clipboard.SetText("2024/01/18")
@@ -138,7 +133,7 @@ Public Class StockOne2Tests
         Open(Sub(run, w)
                  w.Button10.PerformClick()
                  w.Button2.PerformClick()
-                 Pick(w.ListBox2, "7203")
+                 ProgramRun.Pick(w.ListBox2, "7203")
                  w.Button10.PerformClick()
                  Clipboard.SetText("7203")
                  w.Button3.PerformClick()
