@@ -526,10 +526,10 @@ Module Module1
             If remember <> dt_date(ix) Then
                 remember = dt_date(ix)
                 cou += 1
-                ' Walking back from the newest row, ecou is the row where the scou-th distinct
-                ' date is first met.
-                If cou = scou Then
-                    ecou = ix
+                ' Walking back from the newest row, ecou is the row after the one where the
+                ' (scou + 1)-th distinct date is first met, so the newest scou days are whole.
+                If cou = scou + 1 Then
+                    ecou = ix + 1
                     Exit For
                 End If
             End If

@@ -40,7 +40,8 @@ Public Class Form1Tests
               End Sub)
     End Sub
 
-    ' Save Master (100) writes the newest 100 dates of 101, (All) every row.
+    ' Save Master (100) writes the newest 100 whole dates of 101 (four codes each, the oldest
+    ' too), (All) every row.
     <Fact>
     Public Sub SaveMasterWritesTheNewestDays()
         ProgramRun.Start(
@@ -49,9 +50,8 @@ Public Class Form1Tests
                 run.Form1.SaveMaster100ToolStripMenuItem.PerformClick()
                 run.Files.Enqueue("all.csv")
                 run.Form1.SaveMasterAllToolStripMenuItem1.PerformClick()
-                Dim dates = File.ReadAllLines(Path.Combine(run.Folder, "m100.csv")).Select(Function(l) l.Split(","c)(0)).Distinct().ToList()
-                Assert.Equal(100, dates.Count)
-                Assert.Equal(ProgramRun.Dates(101)(1), dates.First())
+                Dim newest = ProgramRun.Master(101).Substring(ProgramRun.Master(1).Length)
+                Assert.Equal(newest, run.Read("m100.csv"))
                 Assert.Equal(ProgramRun.Master(101), run.Read("all.csv"))
             End Sub, "StockMeigara.csv", ProgramRun.Meigara(), "StockMaster.csv", ProgramRun.Master(101))
     End Sub
