@@ -279,7 +279,7 @@ Public Class Chart
                     Dim r As RectangleF = PointBounds(s, i, area, min, max)
                     Select Case s.ChartType
                         Case SeriesChartType.Candlestick
-                            DrawCandle(g, s, p, r, area, min, max)
+                            DrawCandle(g, pen, brush, p, r, area, min, max)
                         Case SeriesChartType.Column
                             g.FillRectangle(brush, r)
                         Case SeriesChartType.Line
@@ -297,21 +297,19 @@ Public Class Chart
 
     ' Y values are high, low, open, close: a high-low line and an open-close box, filled when
     ' the close is below the open.
-    Private Sub DrawCandle(ByVal g As Graphics, ByVal s As Series, ByVal p As DataPoint, ByVal r As RectangleF, ByVal area As Rectangle, ByVal min As Double, ByVal max As Double)
+    Private Sub DrawCandle(ByVal g As Graphics, ByVal pen As Pen, ByVal brush As Brush, ByVal p As DataPoint, ByVal r As RectangleF, ByVal area As Rectangle, ByVal min As Double, ByVal max As Double)
         If p.YValues.Length < 4 Then Exit Sub
         Dim x As Single = r.X + r.Width / 2
         Dim yOpen As Single = ToY(p.YValues(2), min, max, area)
         Dim yClose As Single = ToY(p.YValues(3), min, max, area)
-        Using pen As New Pen(s.Color), brush As New SolidBrush(s.Color)
-            g.DrawLine(pen, x, ToY(p.YValues(0), min, max, area), x, ToY(p.YValues(1), min, max, area))
-            Dim box As New RectangleF(r.X, Math.Min(yOpen, yClose), r.Width, Math.Max(1.0F, Math.Abs(yOpen - yClose)))
-            If p.YValues(3) < p.YValues(2) Then
-                g.FillRectangle(brush, box)
-            Else
-                g.FillRectangle(Brushes.White, box)
-                g.DrawRectangle(pen, box.X, box.Y, box.Width, box.Height)
-            End If
-        End Using
+        g.DrawLine(pen, x, ToY(p.YValues(0), min, max, area), x, ToY(p.YValues(1), min, max, area))
+        Dim box As New RectangleF(r.X, Math.Min(yOpen, yClose), r.Width, Math.Max(1.0F, Math.Abs(yOpen - yClose)))
+        If p.YValues(3) < p.YValues(2) Then
+            g.FillRectangle(brush, box)
+        Else
+            g.FillRectangle(Brushes.White, box)
+            g.DrawRectangle(pen, box.X, box.Y, box.Width, box.Height)
+        End If
     End Sub
 
     ' The point painted at (x, y), the series painted last first.
