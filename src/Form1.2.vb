@@ -179,7 +179,7 @@ Partial Public Class Form1
         '------------------------------------------------------ extract lha files
         For inputfile_now = 0 To inputfile_max - 1
             inputfile_name = ListBox2.Items(inputfile_now)
-            If UCase(inputfile_name.Substring(Len(inputfile_name) - 4, 4)) = ".LZH" Then
+            If UCase(Strings.Right(inputfile_name, 4)) = ".LZH" Then
                 ' Extraction needs the extractor at this fixed path; without it the whole drop
                 ' stops and no CSV in it is read.
                 If File.Exists("C:\Program Files (x86)\Lhasa\Lhasa.exe") Then
@@ -198,7 +198,7 @@ Partial Public Class Form1
         inputfile_max = ListBox2.Items.Count
         For inputfile_now = 0 To inputfile_max - 1
             inputfile_name = ListBox2.Items(inputfile_now)
-            If UCase(inputfile_name.Substring(Len(inputfile_name) - 4, 4)) = ".CSV" Then
+            If UCase(Strings.Right(inputfile_name, 4)) = ".CSV" Then
                 sort_list.Add(ListBox2.Items(inputfile_now))
             End If
         Next

@@ -13,17 +13,29 @@ Partial Public Class Form1
         Dim count As Integer
 
         If e.KeyCode = Keys.Delete Then
-            ' This assumes a row is selected; with no selection, SelectedIndices.Item(0) throws.
+            ' With no row selected, Delete does nothing.
+            If ListView2.SelectedIndices.Count = 0 Then Exit Sub
             idx = Integer.Parse(ListView2.SelectedIndices.Item(0).ToString)
-            count = rc_date.Count '末尾から何番目かで行数を判断する
+            ' The view lists the records newest first, all of them or only those of one kind, so
+            ' the selected row is the record of its kind with as many rows of that kind above it.
+            Dim kind As String = ListView2.Items(idx).Text
+            Dim above As Integer = 0
+            For r As Integer = 0 To idx - 1
+                If ListView2.Items(r).Text = kind Then above += 1
+            Next
+            count = rc_date.Count - 1 '末尾から何番目かで行数を判断する
+            Do While rc_keitai(count) <> kind Or above > 0
+                If rc_keitai(count) = kind Then above -= 1
+                count -= 1
+            Loop
             ' The six rc_ lists are parallel and must lose the same index together, or every later
             ' record would pair fields from different trades.
-            rc_keitai.RemoveAt(count - idx - 1)
-            rc_date.RemoveAt(count - idx - 1)
-            rc_meigara.RemoveAt(count - idx - 1)
-            rc_code.RemoveAt(count - idx - 1)
-            rc_stocks.RemoveAt(count - idx - 1)
-            rc_initprice.RemoveAt(count - idx - 1)
+            rc_keitai.RemoveAt(count)
+            rc_date.RemoveAt(count)
+            rc_meigara.RemoveAt(count)
+            rc_code.RemoveAt(count)
+            rc_stocks.RemoveAt(count)
+            rc_initprice.RemoveAt(count)
         End If
         addlistview2("all")
         selline1 = rc_keitai.Count - 1
@@ -117,7 +129,7 @@ Partial Public Class Form1
         Dim idx As Integer
         Dim items As Integer
 
-        If ListBox4.Items.Count = 0 Then Exit Sub
+        If ListBox4.Items.Count = 0 Or ListBox4.SelectedIndex = -1 Then Exit Sub
         ' Entries are tab-separated with the stock code as the first field, the same layout
         ' ListBox1 uses.
         temp1 = Split(ListBox4.Items(ListBox4.SelectedIndex), Chr(9))
@@ -147,7 +159,7 @@ Partial Public Class Form1
         Dim idx As Integer
 
         If e.KeyCode = Keys.Delete Then
-            If ListBox4.Items.Count = 0 Then Exit Sub
+            If ListBox4.Items.Count = 0 Or ListBox4.SelectedIndex = -1 Then Exit Sub
             idx1 = ListBox4.SelectedIndex
             ListBox4.Items.RemoveAt(idx1)
             ' After a removal the follow file is rewritten in full, one list entry per line.
@@ -219,7 +231,7 @@ Partial Public Class Form1
             workfilename = ListBox2.Items(idx)
             ' LZH archives are extracted before any CSV is read. If the extractor is missing, the
             ' whole drop is abandoned, including plain CSV files.
-            If UCase(workfilename.Substring(Len(workfilename) - 4, 4)) = ".LZH" Then
+            If UCase(Strings.Right(workfilename, 4)) = ".LZH" Then
                 If File.Exists("C:\Program Files (x86)\Lhasa\Lhasa.exe") Then
                     zipextract(workfilename)
                 Else
@@ -236,7 +248,7 @@ Partial Public Class Form1
         For idx = 0 To len1 - 1
             workfilename = ListBox2.Items(idx)
 
-            If UCase(workfilename.Substring(Len(workfilename) - 4, 4)) = ".CSV" Then
+            If UCase(Strings.Right(workfilename, 4)) = ".CSV" Then
                 csvlist.Add(ListBox2.Items(idx))
             End If
         Next

@@ -40,10 +40,8 @@ Partial Public Class Form1
                 If aa1 Then
                     If aa_jyun Then
                         '順位有りダイ3ソート用
-                        For k As Integer = 1 To st.Length - 1
+                        For k As Integer = 0 To st.Length - 1
 
-                            ' The scan starts at index 1, so a heading on the very first line of
-                            ' the paste is never matched.
                             If st(k).ToString = "順位" And cc = 0 Then
                                 cc = 1
                                 If cc = 1 Then  '1なら見出しが存在する
@@ -121,7 +119,7 @@ Partial Public Class Form1
                         Next
 
                     Else
-                        For k As Integer = 1 To st.Length - 1
+                        For k As Integer = 0 To st.Length - 1
 
                             ' Same parsing as the 順位 branch, with the two year high and low
                             ' headings also taking a second column.
@@ -204,9 +202,7 @@ Partial Public Class Form1
                 End If
 
                 If aa_jyun Then
-                    ' Same start at index 1 as above; the first line of the paste is never read as
-                    ' the heading.
-                    For k As Integer = 1 To st.Length - 1
+                    For k As Integer = 0 To st.Length - 1
 
                         If st(k).ToString = "順位" And cc = 0 Then
                             cc = 1
@@ -282,7 +278,7 @@ Partial Public Class Form1
 
 
                 Else  '順位付で無い
-                    For k As Integer = 1 To st.Length - 1
+                    For k As Integer = 0 To st.Length - 1
 
                         If st(k).ToString = "コード" And cc = 0 Then
                             cc = 1
@@ -415,16 +411,14 @@ Partial Public Class Form1
             For i As Integer = 0 To ListView1.Columns.Count - 1
                 msg1 = msg1 + ListView1.Columns(i).Text + vbTab
             Next
-            ' Drops the trailing tab; with no columns msg1 is empty, the length passed is -1 and
-            ' Mid throws.
-            msg1 = Mid(msg1, 1, Len(msg1) - 1)
+            ' Drops the trailing tab; with no columns msg1 is empty and stays so.
+            msg1 = Mid(msg1, 1, Math.Max(Len(msg1) - 1, 0))
             PrintLine(foutid, msg1)
 
             For j As Integer = 0 To ListView1.Items.Count - 1    'ListView1.Items.Count は　ListView1に登録されている行数
                 msg1 = ""
-                ' Each row needs at least as many sub-items as there are columns, or SubItems(k)
-                ' throws.
-                For k As Integer = 0 To ListView1.Columns.Count - 1
+                ' A row with fewer cells than columns is written with the cells it has.
+                For k As Integer = 0 To Math.Min(ListView1.Columns.Count, ListView1.Items(j).SubItems.Count) - 1
                     'ListView1.Items(j).SubItems(k).Text --->> j行のk列を参照する
                     msg1 = msg1 + ListView1.Items(j).SubItems(k).Text + vbTab
                 Next
@@ -471,8 +465,9 @@ Partial Public Class Form1
             ' first line.
             ListView1.Clear()
             errorflag = True
-            ' An empty file makes LineInput throw after the list has already been cleared.
+            ' An empty file leaves the list empty.
             FileOpen(filein1, ofd.FileName, OpenMode.Input)
+            If EOF(filein1) Then FileClose(filein1) : Exit Sub
 
             'View 1行目見出し
             msg_read = LineInput(filein1)
@@ -506,9 +501,8 @@ Partial Public Class Form1
         Dim foutid As Integer
 
         Dim sfd As SaveFileDialog
-        ' Needs a selection in ListBox1; with SelectedIndex -1 this throws before the dialog
-        ' opens.
-        Dim meigara As String = ListBox1.Items(ListBox1.SelectedIndex)
+        ' With nothing selected in ListBox1, the suggested name has no code.
+        Dim meigara As String = ListBox1.SelectedItem
         Dim meigara1() As String = Split(meigara, vbTab)
         Dim filename As String
 
@@ -542,8 +536,7 @@ Partial Public Class Form1
             For i As Integer = 0 To ListView3.Columns.Count - 1
                 filename = filename + ListView3.Columns(i).Text + vbTab
             Next
-            ' filename is reused as the line buffer for the export, and the same -1 length rule as
-            ' in the list save applies when ListView3 has no columns.
+            ' filename is reused as the line buffer for the export; ListView3 always has its columns.
             filename = Mid(filename, 1, Len(filename) - 1)
             PrintLine(foutid, filename)
 
@@ -574,13 +567,13 @@ Partial Public Class Form1
             Exit Sub
         End If
         ' A period longer than the available days is stepped down to the nearest earlier item
-        ' below dt_workdays.Count; with items 5, 20, 60, 120 and 50 days, choosing 120 lands on
-        ' 20. The test is strictly less, so with exactly 60 days, 60 is passed over as well.
+        ' not above dt_workdays.Count; with items 5, 20, 60, 120 and 50 days, choosing 120 lands
+        ' on 20, and with exactly 60 days on 60.
         If Integer.Parse(ComboBox2.Items(ComboBox2.SelectedIndex)) > dt_workdays.Count Then
             ' If no earlier item is smaller, the selection stays as the user chose it.
             For a As Integer = ComboBox2.SelectedIndex To 0 Step -1
 
-                If Integer.Parse(ComboBox2.Items(a)) < dt_workdays.Count Then
+                If Integer.Parse(ComboBox2.Items(a)) <= dt_workdays.Count Then
                     ' Setting SelectedIndex in code does not raise SelectionChangeCommitted, so
                     ' this handler is not re-entered.
                     ComboBox2.SelectedIndex = a
@@ -605,7 +598,7 @@ Partial Public Class Form1
         If Integer.Parse(ComboBox3.Items(ComboBox3.SelectedIndex)) > dt_workdays.Count Then
             For a As Integer = ComboBox3.SelectedIndex To 0 Step -1
 
-                If Integer.Parse(ComboBox3.Items(a)) < dt_workdays.Count Then
+                If Integer.Parse(ComboBox3.Items(a)) <= dt_workdays.Count Then
                     ComboBox3.SelectedIndex = a
                     Exit For
                 End If
@@ -652,9 +645,7 @@ Partial Public Class Form1
         Dim foutid As Integer
 
         Dim sfd As SaveFileDialog
-        ' As in the price table export, nothing selected in ListBox1 makes this throw before the
-        ' dialog opens.
-        Dim meigara As String = ListBox1.Items(ListBox1.SelectedIndex)
+        Dim meigara As String = ListBox1.SelectedItem
         Dim meigara1() As String = Split(meigara, vbTab)
         Dim filename As String
 

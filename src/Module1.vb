@@ -478,8 +478,8 @@ Module Module1
         Dim line As String
         Dim _array As String()
         Dim ix As Integer = 0
-        ' Errors are swallowed. Records read before the error stay in the lists, and the lists are
-        ' never cleared here, so each call appends.
+        ' An error is reported. Records read before it stay in the lists, and the lists are never
+        ' cleared here, so each call appends.
         Try
             FileOpen(FileNum, filename, OpenMode.Input)
             Do Until EOF(FileNum)
@@ -497,7 +497,8 @@ Module Module1
             FileClose(FileNum)
             addlistview2("all")
         Catch ex As Exception
-
+            FileClose(FileNum)
+            MsgBox("Record File Read Error")
         End Try
     End Sub
 
@@ -899,9 +900,9 @@ Module Module1
 
         Dim dtlen As Integer = dt.Length
         Dim ix, ix2 As Integer
-        ' With too few closes the sub returns here, and dt_mave1 keeps whatever the previous call
-        ' left in it.
-        If (dtlen + 1) <= n Then Exit Sub
+        ' With too few closes (dt holds them from index 1) the sub returns here, and dt_mave1 keeps
+        ' whatever the previous call left in it.
+        If dtlen <= n Then Exit Sub
         Dim tot As Single = 0
         ReDim dt_mave1(dtlen + 1)
         ' ix2 is 0 on the first pass and n + 1 after every inner loop. So from the second pass on,
@@ -929,7 +930,7 @@ Module Module1
         Dim dtlen As Integer = dt.Length
         Dim ix, ix2 As Integer
         ' As in mave1: with too few closes, dt_mave2 keeps the previous call's values.
-        If (dtlen + 1) <= n Then Exit Sub
+        If dtlen <= n Then Exit Sub
         Dim tot As Single = 0
         ReDim dt_mave2(dtlen)
         ' Same averaging rule as mave1: each average covers the n closes before the point, and

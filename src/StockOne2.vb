@@ -17,7 +17,7 @@ Public Class StockOne2
         Label5.Text = ""
 
         ' Form1.ListBox1 holds two leading entries that are not copied, so local indices are two
-        ' lower than Form1's.
+        ' lower than Form1's; with one of those two selected, nothing is selected here.
         If Form1.ListBox1.SelectedIndex = -1 Then Exit Sub
         Dim in1 As Integer
         Dim c As Integer
@@ -27,7 +27,7 @@ Public Class StockOne2
             ListBox2.Items.Add(Form1.ListBox1.Items(c))
         Next
         Form1.ListBox1.SelectedIndex = in1
-        ListBox1.SelectedIndex = in1 - 2
+        ListBox1.SelectedIndex = Math.Max(in1 - 2, -1)
         drawgraph2(1)
     End Sub
 
@@ -42,7 +42,8 @@ Public Class StockOne2
     ''' </summary>
     Private Sub drawgraph2(ByVal switch As Integer)
 
-        If ListBox1.SelectedIndex = -1 And ListBox2.SelectedIndex = -1 Then Exit Sub
+        ' Both switches chart the ListBox1 stock, so nothing is drawn while none is selected.
+        If ListBox1.SelectedIndex = -1 Then Exit Sub
 
         If switch = 1 Then
 
@@ -474,6 +475,7 @@ jump1:
                         Next
                     End If
                 Catch ex As Exception
+                    FileClose(filenumber)
                     MsgBox("為替ファイルの読み込みエラー")
                     Exit Sub
                 End Try
@@ -524,7 +526,7 @@ jump1:
         extention = ""
         For c As Integer = 0 To file1.Length - 1
             ' Takes the last four characters, lowercased, so ".CSV" also passes.
-            extention = LCase(Mid(file1(c), Len(file1(c)) - 3, 4))
+            extention = LCase(Strings.Right(file1(c), 4))
             If extention = ".csv" Then
                 ' Each CSV entry is "code<TAB>file name<TAB>folder", the layout ListBox2_Click
                 ' splits. The code is the file's position in this drop, from 0001, so separate
@@ -591,7 +593,7 @@ jump1:
             ListBox2.Items.Add(Form1.ListBox1.Items(c))
         Next
         Form1.ListBox1.SelectedIndex = in1
-        ListBox1.SelectedIndex = in1 - 2
+        ListBox1.SelectedIndex = Math.Max(in1 - 2, -1)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
@@ -627,7 +629,8 @@ jump1:
         in2 = ListBox2.SelectedIndex
         Dim sp() As String
         sp = Split(ListBox2.Items(in2), vbTab)
-        score = Integer.Parse(Form1.ComboBox1.Items(Form1.ComboBox1.SelectedIndex))
+        ' "Over" takes every loaded date, as in Form1.
+        score = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
 
         ' Codes below 1000 are CSV entries and are refused here. The batch takes only codes above
         ' 1000.
@@ -710,14 +713,13 @@ jump1:
         Next
 
         ' Pairs are matched by position in scan order, not by date. Only the shorter count of
-        ' pairs enters the covariance.
+        ' pairs enters the covariance; each σ keeps its own count.
         If index2 >= index Then
             For stindex = 0 To index - 1
                 sigma_xy = sigma_xy + (par_x(stindex) - ave_x) * (par_y(stindex) - ave_y)
             Next
         Else
-            index = index2
-            For stindex = 0 To index - 1
+            For stindex = 0 To index2 - 1
                 sigma_xy = sigma_xy + (par_x(stindex) - ave_x) * (par_y(stindex) - ave_y)
             Next
         End If
@@ -725,7 +727,7 @@ jump1:
         sigma_x = Math.Sqrt(sigma_x / (index))
         sigma_y = Math.Sqrt(sigma_y / (index2))
 
-        sigma_xy /= index
+        sigma_xy /= Math.Min(index, index2)
 
         sigma = sigma_xy / (sigma_x) / (sigma_y)
 
@@ -735,7 +737,7 @@ jump1:
     ''' <summary>
     ''' Returns the mean, population standard deviation, count and last close of code h between d1
     ''' and d2 inclusive, compared as strings. The arrays are scanned upward, so "last" is the
-    ''' highest index in range. With no row in range, reading dist(total - 1) throws.
+    ''' highest index in range. With no row in range, N is 0 and the last close 0.
     ''' </summary>
     Private Function dt_sigma2(ByVal d1 As String, ByVal d2 As String, ByVal h As Integer) As Single()
         Dim dist As ArrayList
@@ -761,7 +763,7 @@ jump1:
         sigma_x = Math.Sqrt(sigma_x / total)
         Dim sigma_x2(3) As Single
         sigma_x2(0) = ave_x : sigma_x2(1) = sigma_x : sigma_x2(2) = total
-        sigma_x2(3) = dist(total - 1)
+        If total <> 0 Then sigma_x2(3) = dist(total - 1)
 
         Return sigma_x2
     End Function
@@ -787,7 +789,7 @@ jump1:
         Dim c As Integer, in2 As Integer, score As Integer, filleNo As Integer
 
         in2 = ListBox2.SelectedIndex
-        score = Integer.Parse(Form1.ComboBox1.Items(Form1.ComboBox1.SelectedIndex))
+        score = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
 
         Button6.Enabled = False : Button8.Enabled = True : canceled = False
         ' Event_sw = 1 makes the other handlers return at once while DoEvents below lets clicks

@@ -7,7 +7,7 @@ Public Class StockOne3
     ''' Reads the glossary file into TreeView1 and into dt_setsumei / dt_setsumei2, which share
     ''' indices. A line with no tab is a heading, and a line starting with a tab is a subheading. A
     ''' line whose first tab is at position 5 (four characters before it) is an entry: code, name,
-    ''' description.
+    ''' description. Any other line with a tab, or one out of place, is passed over.
     ''' </summary>
     Private Sub StockOne3_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         '
@@ -60,9 +60,9 @@ Public Class StockOne3
                                 If str = "" Then str = LineInput(fno1)
 
                                 If InStr(str, vbTab) = 5 Then '変数と説明文
-                                    ' An entry line needs at least three tab-separated fields,
-                                    ' since s(2) is read.
-                                    s = Split(str, vbTab)
+                                    ' The added tab gives an entry without a description an
+                                    ' empty third field.
+                                    s = Split(str & vbTab, vbTab)
                                     tn2.Nodes.Add(s(0) + " " + s(1))
                                     str = ""
 
@@ -70,16 +70,22 @@ Public Class StockOne3
                                     ' sub2 keeps its leading tab, so the second title line reads
                                     ' "heading : <tab>subheading".
                                     dt_setsumei2.Add(s(0).ToString + " " + s(1).ToString + " " + s(2).ToString + Chr(13) + Chr(10) + sub1 + " : " + sub2) '説明文
+                                ElseIf InStr(str, vbTab) > 1 Then
+                                    str = ""
                                 Else
 
                                     Exit While
                                 End If
                             End While
+                        ElseIf InStr(str, vbTab) > 1 Then
+                            str = ""
                         Else
 
                             Exit While
                         End If
                     End While
+                Else
+                    str = ""
                 End If
             End While
             FileClose(fno1)
@@ -94,6 +100,7 @@ Public Class StockOne3
         ' The list box index is used as a column index. This holds because the list boxes list the
         ' headers in column order, and the Mask column, which they may omit, is last.
         Dim teiin As Integer = ListBox1.SelectedIndex
+        If teiin = -1 Then Exit Sub
         Dim wk As String = ListView1.Items(0).SubItems(teiin).Text
         ' A column counts as chartable when its first non-"-" value parses as Decimal. A column
         ' holding only "-" is rejected.
@@ -123,6 +130,8 @@ Public Class StockOne3
             Dim XX As Single = dp.YValues(0)
 
             Dim al As Integer = result.PointIndex
+            ' The blue point's code follows those of the red points in dt_index3.
+            If result.Series.Name = "散布図1" Then al = dt_index3.Count - 1
 
             ' PointIndex indexes dt_index3 because graphxy adds one code there for each row it
             ' adds to the table.
@@ -159,6 +168,7 @@ Public Class StockOne3
         Dim wk4 As Decimal
 
         Dim teiin As Integer = ListBox2.SelectedIndex
+        If teiin = -1 Then Exit Sub
         Dim wk As String = ListView1.Items(0).SubItems(teiin).Text
         If wk = "-" Then
             For i As Integer = 1 To ListView1.Items.Count - 1
@@ -397,6 +407,8 @@ Public Class StockOne3
             ListBox2.Items.Add("Data-2")
 
             For j As Integer = 1 To str.Length - 1
+                ' A blank line, such as the one after a closing line break, is no row.
+                If str(j) = "" Then Continue For
                 str(j) = str(j) & vbTab & "-" & vbTab & "-" & vbTab & "-" 'データ書込
                 str2 = Split(str(j), vbTab) 'コラム
                 ListView1.Items.Add(New ListViewItem(str2))
@@ -408,7 +420,7 @@ Public Class StockOne3
         End If
 
         'Delキーの押下
-        If e.KeyCode = Keys.Delete Then
+        If e.KeyCode = Keys.Delete And ListView1.SelectedItems.Count > 0 Then
             Dim col As Integer = ListView1.Columns.Count
             Dim flg As Integer = 0
 
@@ -427,7 +439,7 @@ Public Class StockOne3
         End If
 
         'Insertキーの押下
-        If e.KeyCode = Keys.Insert Then
+        If e.KeyCode = Keys.Insert And ListView1.SelectedItems.Count > 0 Then
             Dim col As Integer = ListView1.Columns.Count
             Dim flg As Integer = 0
 
@@ -567,6 +579,7 @@ Public Class StockOne3
         If Not r = "" And Not max_sw = 0 Then
             ' This series is added after the red one, so the blue point is drawn over it.
             Dim srs2 As Series = Chart1.Series.Add("散布図1")
+            dt_index3.Add(r)
             Dim xx As Single = Single.Parse(ListView1.Items(max_idx).SubItems(ListBox1.SelectedIndex).Text)
             Dim yy As Single = Single.Parse(ListView1.Items(max_idx).SubItems(ListBox2.SelectedIndex).Text)
             With srs2
@@ -657,12 +670,13 @@ Public Class StockOne3
                 wk = wk & ListView1.Columns(i).Text & vbTab
             Next
 
-            ' Drops the trailing tab.
-            wk = Mid(wk, 1, Len(wk) - 1)
+            ' Drops the trailing tab; with no columns wk is empty and stays so.
+            wk = Mid(wk, 1, Math.Max(Len(wk) - 1, 0))
             PrintLine(fno1, wk)
             For i As Integer = 0 To ListView1.Items.Count - 1
                 wk = ""
-                For j As Integer = 0 To ListView1.Columns.Count - 1
+                ' A row with fewer cells than columns is written with the cells it has.
+                For j As Integer = 0 To Math.Min(ListView1.Columns.Count, ListView1.Items(i).SubItems.Count) - 1
                     wk = wk & ListView1.Items(i).SubItems(j).Text & vbTab
                 Next
                 wk = Mid(wk, 1, Len(wk) - 1)
@@ -841,7 +855,7 @@ Public Class StockOne3
         Next
 
         'Data-1 列位置の特定
-        Dim col_data As Integer = 0
+        Dim col_data As Integer = -1
         For i As Integer = 0 To list_col - 1
             If ListView1.Columns(i).Text = "Data-1" Then
                 col_data = i
@@ -849,8 +863,9 @@ Public Class StockOne3
             End If
         Next
 
-        ' Data-1 must not be the last column; the pasted layout keeps Data-2 and Mask after it.
-        If col_data >= list_col - 1 Then
+        ' Data-1 must be there and not be the last column; the pasted layout keeps Data-2 and Mask
+        ' after it.
+        If col_data = -1 Or col_data >= list_col - 1 Then
             MsgBox("データの格納場所が見つかりません")
             Event_sw = 0
             Exit Sub
@@ -932,15 +947,15 @@ Public Class StockOne3
         j4 = 0
         i4 = 0
         ' Second merge walk, matching list rows against matched codes. Codes are compared as
-        ' integers here, so a first-column value that is not an integer throws.
+        ' numbers here; a first-column value that is not a number counts as 0 and gets nothing.
         Do While i4 < list_row And j4 < g_array2.Count - 1
-            If Int32.Parse(ListView1.Items(i4).SubItems(0).Text) = g_array2(j4) Then
+            If Val(ListView1.Items(i4).SubItems(0).Text) = g_array2(j4) Then
                 ListView1.Items(i4).SubItems(col_data).Text = f_array2(j4).ToString
                 i4 += 1
                 j4 += 1
             Else
-                If Int32.Parse(ListView1.Items(i4).SubItems(0).Text) > g_array2(j4) Then j4 += 1
-                If Int32.Parse(ListView1.Items(i4).SubItems(0).Text) < g_array2(j4) Then i4 += 1
+                If Val(ListView1.Items(i4).SubItems(0).Text) > g_array2(j4) Then j4 += 1
+                If Val(ListView1.Items(i4).SubItems(0).Text) < g_array2(j4) Then i4 += 1
             End If
         Loop
         Event_sw = 0

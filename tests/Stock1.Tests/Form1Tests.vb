@@ -232,6 +232,10 @@ Public Class Form1Tests
                   Assert.StartsWith("7203", CStr(f.ListBox1.SelectedItem))
                   ProgramRun.Key(f.ListBox4, Keys.Delete)
                   Assert.Equal({"6758" & vbTab & "ソニー"}, run.Lines("StockFollow.txt"))
+                  f.ListBox4.SelectedIndex = -1
+                  ProgramRun.Click(f.ListBox4)
+                  ProgramRun.Key(f.ListBox4, Keys.Delete)
+                  Assert.Equal({"6758" & vbTab & "ソニー"}, run.Lines("StockFollow.txt"))
               End Sub)
     End Sub
 
@@ -329,6 +333,13 @@ Public Class Form1Tests
                   f.ListView2.Items(2).Selected = True
                   ProgramRun.Key(f.ListView2, Keys.Delete)
                   Assert.Equal({"売,2024/02/14,ソニー,6758,100,3500", "入,2024/02/14,入金,0001,1,50000"}, run.Lines("StockRecording.rec"))
+                  f.Button10.PerformClick()
+                  f.ListView2.Items(0).Selected = True
+                  ProgramRun.Key(f.ListView2, Keys.Delete)
+                  Assert.Equal({"入,2024/02/14,入金,0001,1,50000"}, run.Lines("StockRecording.rec"))
+                  f.ListView2.SelectedItems.Clear()
+                  ProgramRun.Key(f.ListView2, Keys.Delete)
+                  Assert.Equal({"入,2024/02/14,入金,0001,1,50000"}, run.Lines("StockRecording.rec"))
               End Sub)
     End Sub
 
@@ -382,6 +393,11 @@ Public Class Form1Tests
                   f.ListView1.Items(0).Selected = True
                   ProgramRun.Click(f.ListView1)
                   Assert.StartsWith("6758", CStr(f.ListBox1.SelectedItem))
+                  run.Files.Enqueue("rank.txt")
+                  f.Button2.PerformClick()
+                  Assert.Equal({"順位" & vbTab & "コード" & vbTab & "市場" & vbTab & "名称" & vbTab & "取引値" & vbTab & "取引値",
+                                "1" & vbTab & "6758" & vbTab & "東証2部" & vbTab & "ソニー" & vbTab & "3,300",
+                                "2" & vbTab & "7203" & vbTab & "東証1部" & vbTab & "トヨタ自動車" & vbTab & "2,300"}, run.Lines("rank.txt"))
                   f.Button1.PerformClick()
                   Assert.Equal(0, f.ListView1.Columns.Count)
                   Paste(f.ListView1, RankingByCell)
@@ -419,6 +435,7 @@ Public Class Form1Tests
                   Assert.Equal("No." & vbTab & "日付" & vbTab & "銘柄" & vbTab & "区分" & vbTab & "始値" & vbTab & "高値" & vbTab & "安値" & vbTab & "終値" & vbTab & "出来高", lines(0))
                   Assert.Equal("30" & vbTab & "2024/02/14" & vbTab & "9984" & vbTab & "1" & vbTab & "4,300" & vbTab & "4,320" & vbTab & "4,280" & vbTab & "4,295" & vbTab & "30,000", lines(1))
                   Assert.Equal(31, lines.Length)
+                  run.Form1.ListBox1.SelectedIndex = -1
                   run.Files.Enqueue("list.csv")
                   run.Form1.Button13.PerformClick()
                   Assert.Equal(run.Form1.ListBox1.Items.Cast(Of String)(), run.Lines("list.csv"))

@@ -25,7 +25,7 @@ Public Class RuleTests
     End Sub
 
     ' Each average covers the n closes before its point; points up to n keep their own close.
-    ' Too few closes leave the previous averages.
+    ' Fewer than n closes leave the previous averages.
     <Fact>
     Public Sub MovingAveragesCoverTheClosesBeforeEachPoint()
         Dim closes As Single() = {0, 1, 2, 4, 8, 16, 32}
@@ -33,8 +33,10 @@ Public Class RuleTests
         Module1.mave2(closes, 2)
         Assert.Equal(New Single() {1, 2, 1.5, 3, 6, 12}, Module1.dt_mave1.Skip(1).Take(6))
         Assert.Equal(Module1.dt_mave1.Take(7), Module1.dt_mave2.Take(7))
-        Module1.mave1(New Single() {0, 5}, 3)
+        Module1.mave1(New Single() {0, 5, 6}, 3)
+        Module1.mave2(New Single() {0, 5, 6}, 3)
         Assert.Equal(12.0F, Module1.dt_mave1(6))
+        Assert.Equal(12.0F, Module1.dt_mave2(6))
     End Sub
 
     ' The list keeps codes whose latest close lies within the chosen share of their range above the low.

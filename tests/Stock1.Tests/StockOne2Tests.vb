@@ -18,6 +18,8 @@ Public Class StockOne2Tests
         Return w.Chart1.Series.Single(Function(s) s.Name = name).Points
     End Function
 
+    ' With the deposit or withdrawal row chosen in Form1, no stock is selected here; an entry of
+    ' the second list still shows its table.
     <Fact>
     Public Sub OpensWithTheListAndTheSelectedStocksChart()
         Open(Sub(run, w)
@@ -26,6 +28,17 @@ Public Class StockOne2Tests
                  Assert.Equal("トヨタ自動車", w.Chart1.Titles.Single())
                  Assert.Equal(30, Points(w, "ローソク").Count)
                  Assert.Equal({2030.0, 1990.0, 2010.0, 2015.0}, Points(w, "ローソク")(0).YValues)
+                 For Each row In {0, 1}
+                     w.Close()
+                     run.Form1.ListBox1.SelectedIndex = row
+                     ProgramRun.Click(run.Form1.ListBox1)
+                     run.Form1.WindowsToolStripMenuItem.PerformClick()
+                     w = Application.OpenForms.OfType(Of StockOne2)().Single()
+                     Assert.Equal(-1, w.ListBox1.SelectedIndex)
+                     w.Button2.PerformClick()
+                     ProgramRun.Pick(w.ListBox2, "6758")
+                     Assert.Equal(30, w.ListView1.Items.Count)
+                 Next
              End Sub)
     End Sub
 
@@ -89,9 +102,18 @@ Public Class StockOne2Tests
              End Sub, "usdjpy.csv", rates.ToString(), "bad.csv", "日付" & vbCrLf)
     End Sub
 
-    ' 1001 and 9984 move alike, so their correlation is 1; the batch writes one line a code.
+    ' 1001 and 9984 move alike, so their correlation is 1; the batch writes one line a code. 1301
+    ' moves as 1001 on its last 20 days only: the correlation is the same whichever is selected,
+    ' and with the data size Over as well.
     <Fact>
     Public Sub CorrelationAndBatchRun()
+        Dim master As New System.Text.StringBuilder
+        For day As Integer = 1 To 30
+            For Each code In {1001, 6758, 7203, 9984}
+                master.Append(ProgramRun.MasterLine(code, day)).Append(vbCrLf)
+            Next
+            If day > 10 Then master.Append(ProgramRun.MasterLine(1001, day).Replace(",1001,", ",1301,")).Append(vbCrLf)
+        Next
         Open(Sub(run, w)
                  w.Button2.PerformClick()
                  ProgramRun.Pick(w.ListBox1, "1001")
@@ -102,13 +124,26 @@ Public Class StockOne2Tests
                  w.Button6.PerformClick()
                  Dim lines = run.Lines("StockCorrelation.txt")
                  Assert.StartsWith("Data: 200" & vbTab, lines(0))
-                 Assert.Equal({"1001" & vbTab & "日経平均" & vbTab & "1.000", "9984" & vbTab & "ソフトバンク" & vbTab & "1.000"}, {lines(1), lines(4)})
-                 Assert.StartsWith("End" & vbTab, lines(5))
+                 Assert.Equal({"1001" & vbTab & "日経平均" & vbTab & "1.000", "9984" & vbTab & "ソフトバンク" & vbTab & "1.000"}, {lines(1), lines(5)})
+                 Assert.StartsWith("End" & vbTab, lines(6))
                  w.BeginInvoke(New MethodInvoker(Sub() w.Button8.PerformClick()))
                  w.Button6.PerformClick()
                  Assert.Equal({"処理を中止します"}, run.Messages)
-                 Assert.StartsWith("End" & vbTab, run.Lines("StockCorrelation.txt")(7))
-             End Sub)
+                 Assert.StartsWith("End" & vbTab, run.Lines("StockCorrelation.txt")(8))
+                 ProgramRun.Pick(w.ListBox2, "1301")
+                 w.Button5.PerformClick()
+                 Assert.Equal("相関　：  .665", w.Label1.Text)
+                 ProgramRun.Pick(w.ListBox1, "1301")
+                 ProgramRun.Pick(w.ListBox2, "1001")
+                 w.Button5.PerformClick()
+                 Assert.Equal("相関　：  .665", w.Label1.Text)
+                 run.Form1.ComboBox1.SelectedIndex = 5
+                 w.Label1.Text = ""
+                 w.Button5.PerformClick()
+                 Assert.Equal("相関　：  .665", w.Label1.Text)
+                 w.Button6.PerformClick()
+                 Assert.StartsWith("Data: 30" & vbTab, run.Lines("StockCorrelation.txt")(9))
+             End Sub, "StockMeigara.csv", ProgramRun.Meigara() & "1301,""極洋""" & vbCrLf, "StockMaster.csv", master.ToString())
     End Sub
 
     ' Mean, σ and N of 7203's closes from 2024/01/04 to 2024/01/18, bands around the last close.
@@ -125,6 +160,12 @@ Public Class StockOne2Tests
                  Assert.Equal("Ave: 2060 σ: 31 N: 11", w.Label5.Text)
                  Assert.Equal({"68%", "2136", "2074"}, ProgramRun.Rows(w.ListView2)(0))
                  Assert.Equal({"99.7%", "2199", "2011"}, ProgramRun.Rows(w.ListView2)(2))
+                 Clipboard.SetText("2023/01/04")
+                 w.Button3.PerformClick()
+                 Clipboard.SetText("2023/01/18")
+                 w.Button9.PerformClick()
+                 w.Button10.PerformClick()
+                 Assert.Equal("Ave: 0 σ: NaN N: 0", w.Label5.Text)
              End Sub)
     End Sub
 

@@ -1,8 +1,9 @@
 Imports Stock1
 
 Public Class StockOne3Tests
-    Private Const Glossary As String = "指標" & vbCrLf & vbTab & "財務" & vbCrLf & "7203" & vbTab & "トヨタ自動車" & vbTab & "自動車メーカー" & vbCrLf &
-        "6758" & vbTab & "ソニー" & vbTab & "電機" & vbCrLf
+    ' A subheading before any heading and an entry with a five-character code are passed over.
+    Private Const Glossary As String = vbTab & "前書き" & vbCrLf & "指標" & vbCrLf & vbTab & "財務" & vbCrLf & "7203" & vbTab & "トヨタ自動車" & vbTab & "自動車メーカー" & vbCrLf &
+        "12345" & vbTab & "長いコード" & vbTab & "説明" & vbCrLf & "6758" & vbTab & "ソニー" & vbTab & "電機" & vbCrLf
     Private Const Table As String = "SC" & vbTab & "名称" & vbTab & "PER" & vbTab & "PBR" & vbCrLf & "7203" & vbTab & "トヨタ自動車" & vbTab & "10.5" & vbTab & "1.2" & vbCrLf &
         "6758" & vbTab & "ソニー" & vbTab & "20.1" & vbTab & "2.5" & vbCrLf & "9984" & vbTab & "ソフトバンク" & vbTab & "8.2" & vbTab & "3.1"
 
@@ -45,6 +46,8 @@ Public Class StockOne3Tests
                  Assert.Equal({"SC", "名称", "PER", "PBR", "Data-1", "Data-2", "Mask"}, w.ListView1.Columns.Cast(Of ColumnHeader)().Select(Function(c) c.Text))
                  Assert.Equal({"SC", "名称", "PER", "PBR", "Data-1", "Data-2"}, w.ListBox2.Items.Cast(Of String)())
                  Assert.Equal({"7203", "トヨタ自動車", "10.5", "1.2", "-", "-", "-"}, ProgramRun.Rows(w.ListView1)(0))
+                 Form1Tests.Paste(w.ListView1, Table & vbCrLf)
+                 Assert.Equal(3, w.ListView1.Items.Count)
              End Sub)
     End Sub
 
@@ -65,6 +68,15 @@ Public Class StockOne3Tests
                  Assert.Equal(Drawing.Color.Blue, blue.Color)
                  Assert.Equal(10.5, Math.Round(blue.Points.Single().XValue, 1))
                  Assert.Equal("7203 トヨタ自動車 自動車メーカー" & vbCrLf & "指標 : " & vbTab & "財務", w.Chart1.Titles.Single())
+                 ProgramRun.ClickPoint(w.Chart1, "散布図", 1)
+                 Clipboard.SetText("0000")
+                 ProgramRun.ClickPoint(w.Chart1, "散布図1", 0)
+                 Assert.Equal("6758", Clipboard.GetText())
+                 Assert.True(w.ListView1.Items(1).Selected)
+                 w.ListBox1.SelectedIndex = -1
+                 ProgramRun.Click(w.ListBox1)
+                 w.ListBox2.SelectedIndex = -1
+                 ProgramRun.Click(w.ListBox2)
              End Sub)
     End Sub
 
@@ -99,6 +111,10 @@ Public Class StockOne3Tests
                  Assert.Equal({"-", "-", "Mask"}, Column(w, 6))
                  ProgramRun.Key(w.ListView1, Keys.Control Or Keys.Back)
                  Assert.Equal({"-", "-", "-"}, Column(w, 6))
+                 w.ListView1.SelectedItems.Clear()
+                 ProgramRun.Key(w.ListView1, Keys.Delete)
+                 ProgramRun.Key(w.ListView1, Keys.Insert)
+                 Assert.Equal({"-", "-", "-"}, Column(w, 6))
              End Sub)
     End Sub
 
@@ -125,10 +141,12 @@ Public Class StockOne3Tests
              End Sub)
     End Sub
 
-    ' % change of close from the start to the end date, written into Data-1 once the codes are sorted.
+    ' % change of close from the start to the end date, written into Data-1 once the codes are sorted;
+    ' a row without a code gets none, and a list without Data-1 is refused.
     <Fact>
     Public Sub DataOneGetsThePercentChangeBetweenTwoDates()
         Open(Sub(run, w)
+                 Form1Tests.Paste(w.ListView1, Table & vbCrLf & "-" & vbTab & "未定" & vbTab & "-" & vbTab & "-")
                  Clipboard.SetText("2024-01-04")
                  w.Button4.PerformClick()
                  Clipboard.SetText("2024/01/18")
@@ -142,9 +160,15 @@ Public Class StockOne3Tests
                  w.Button6.PerformClick()
                  Assert.Equal({"日付データでは、ないようです", "日付は、計算終了日よりも前にしてください", "SCコードをソートしてから計算してください"}, run.Messages)
                  Dim changes = Column(w, 4).ToList()
-                 Assert.StartsWith("3.49", changes(0))
-                 Assert.StartsWith("4.46", changes(1))
-                 Assert.StartsWith("2.61", changes(2))
+                 Assert.Equal("-", changes(0))
+                 Assert.StartsWith("3.49", changes(1))
+                 Assert.StartsWith("4.46", changes(2))
+                 Assert.StartsWith("2.61", changes(3))
+                 run.Write("plain.txt", "SC" & vbTab & "PER" & vbCrLf & "7203" & vbTab & "10.5" & vbCrLf)
+                 ProgramRun.Drop(w.ListView1, Path.Combine(run.Folder, "plain.txt"))
+                 w.Button6.PerformClick()
+                 Assert.Equal("データの格納場所が見つかりません", run.Messages.Last())
+                 Assert.Equal({"7203", "10.5"}, ProgramRun.Rows(w.ListView1).Single())
              End Sub)
     End Sub
 
