@@ -126,12 +126,12 @@ Module Module1
                 _array = Split(line, ",")
                 ' Lines with an empty second field are skipped. A line with no comma raises, and
                 ' the catch replaces the whole list with a single message item.
-                If Len(_array(1).ToString) <> 0 Then
+                If Len(_array(1)) <> 0 Then
                     ' Each item is the code, a tab, then the name with quotes removed. drawgraph
                     ' takes the code from the first four characters and the title from the sixth
                     ' on, so codes must be four characters wide.
-                    Form1.ListBox1.Items.Add(_array(0).ToString & Chr(9) & _
-                        Replace(_array(1).ToString, """", ""))
+                    Form1.ListBox1.Items.Add(_array(0) & Chr(9) & _
+                        Replace(_array(1), """", ""))
                 End If
             Loop
             FileClose(FileNum)
@@ -311,14 +311,11 @@ Module Module1
     '-------Master file reading  to  var ----------'
 
     Public Sub read_file(filename As String)
-        Dim WorkLine As String
         Dim FileNum As Integer
         Dim line As String
         Dim _array As String()
         Dim remember As String = ""
-        Dim ix As Integer
         Dim intArr As Integer = 1000000
-        Dim Kubun As Integer
         dt_ttl = 0
         Dim kaisuu As Double = 0.0
         Dim bar_kaisuu As Integer = 0
@@ -369,16 +366,16 @@ Module Module1
                 ' When kaisuu reaches a multiple of 1,000,000, all nine arrays grow to the next
                 ' multiple. At row 1,000,000 the upper bound becomes 2,000,000, so the next row
                 ' always has a slot.
-                If kaisuu Mod 1000000 = 0 Then
-                    ReDim Preserve dt_date(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_meigara(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_kubun(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_hajimene(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_takane(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_yasune(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_owarine(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_dekidaka(CLng(kaisuu \ 1000000 + 1) * 1000000)
-                    ReDim Preserve dt_select(CLng(kaisuu \ 1000000 + 1) * 1000000)
+                If kaisuu Mod intArr = 0 Then
+                    ReDim Preserve dt_date((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_meigara((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_kubun((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_hajimene((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_takane((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_yasune((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_owarine((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_dekidaka((kaisuu \ intArr + 1) * intArr)
+                    ReDim Preserve dt_select((kaisuu \ intArr + 1) * intArr)
                 End If
 
                 ' The progress bar counts distinct dates, not lines, and is capped at file_days.
@@ -446,9 +443,9 @@ Module Module1
                 Form1.DateTimePicker2.MinDate = DateTime.Parse(dt_date(1))
                 Form1.DateTimePicker2.Value = DateTime.Parse(dt_date(dt_ttl))
                 If Form1.ListBox1.SelectedIndex <> -1 Then
-                    Dim Kubun2() As String = _
+                    Dim arr() As String = _
                         Split(Form1.ListBox1.Items(Form1.ListBox1.SelectedIndex), Chr(9))
-                    datalist(Integer.Parse(Kubun2(0)))
+                    datalist(Integer.Parse(arr(0)))
                     drawgraph()
                 End If
                 Form1.SaveMasterToolStripMenuItem.Enabled = True
@@ -485,14 +482,14 @@ Module Module1
             Do Until EOF(FileNum)
                 ' The seven extra commas make indices 0 to 5 exist even for short lines; missing
                 ' fields become empty strings.
-                line = (LineInput(FileNum) & ",,,,,,,").ToString
+                line = LineInput(FileNum) & ",,,,,,,"
                 _array = line.Split(",")
-                rc_keitai.Add(_array(0).ToString)
-                rc_date.Add(_array(1).ToString)
-                rc_meigara.Add(_array(2).ToString)
-                rc_code.Add(_array(3).ToString)
-                rc_stocks.Add(_array(4).ToString)
-                rc_initprice.Add(_array(5).ToString)
+                rc_keitai.Add(_array(0))
+                rc_date.Add(_array(1))
+                rc_meigara.Add(_array(2))
+                rc_code.Add(_array(3))
+                rc_stocks.Add(_array(4))
+                rc_initprice.Add(_array(5))
             Loop
             FileClose(FileNum)
             addlistview2("all")
@@ -603,7 +600,7 @@ Module Module1
         ' before the Try.
         Dim sw As New System.IO.StreamWriter(filename, True, System.Text.Encoding.GetEncoding("shift_jis"))
         Try
-            sw.WriteLine(dt.ToString)
+            sw.WriteLine(dt)
         Catch ex As Exception
             MsgBox("Follow up File Save Error")
 
@@ -654,25 +651,15 @@ Module Module1
         dt_start = Form1.DateTimePicker1.Value
         dt_end = Form1.DateTimePicker2.Value
         dt_index.Clear()
-        Dim iii As Integer
-        Dim yyy As Single
-        Dim aaa() As Single
-        Dim bbb As Single
-        Dim ccc() As Single
-        Dim ddd() As Single
-        Dim ttt() As Single
+        Dim lowest As Single
+        Dim highest As Single
 
         '---Daily graph
         '
-        Dim zzz As Integer = Form1.ListBox1.SelectedIndex
         Dim ix As Integer
-        Dim iy As Integer
-        Dim ix2 As Integer
-        Dim seqcode As String = CStr(Form1.ListBox1.Items(zzz))
+        Dim seqcode As String = CStr(Form1.ListBox1.Items(Form1.ListBox1.SelectedIndex))
         ' The code is taken from the first four characters of the list item.
         Dim m1 As Integer = Val(Mid(seqcode, 1, 4))
-        Dim day_of_week As Integer
-        Dim cou As Integer
         Dim dt_ments As Integer = Integer.Parse(Form1.ComboBox2.Items(Form1.ComboBox2.SelectedIndex))
         Dim dt_mentsl As Integer = Integer.Parse(Form1.ComboBox3.Items(Form1.ComboBox3.SelectedIndex))
         ReDim SelectedClosePrices(CInt(dt_ttl))
@@ -721,12 +708,10 @@ Module Module1
                         ' Mcount counts plotted rows and indexes the averages with them.
                         row(7) = dt_mave1(Mcount)
                         row(8) = dt_mave2(Mcount)
-                        Dim dkjces As Date = CDate(dt_date(ix))
-                        Dim kosres As Integer = dkjces.Month
                         ' Volume goes to the "color" column in odd months and to "出来高" in even
                         ' months. The two column series draw in different colors, so months
                         ' alternate in shade.
-                        If Integer.Parse(kosres.ToString) Mod 2 = 1 Then
+                        If CDate(dt_date(ix)).Month Mod 2 = 1 Then
                             row(9) = dt_dekidaka(ix)
                         Else
                             row(5) = dt_dekidaka(ix)
@@ -750,9 +735,7 @@ Module Module1
                     Mcount += 1
                     row(7) = dt_mave1(Mcount)
                     row(8) = dt_mave2(Mcount)
-                    Dim dkjces As Date = CDate(dt_date(ix))
-                    Dim kosres As Integer = dkjces.Month
-                    If Integer.Parse(kosres.ToString) Mod 2 = 1 Then
+                    If CDate(dt_date(ix)).Month Mod 2 = 1 Then
                         row(9) = dt_dekidaka(ix)
                     Else
                         row(5) = dt_dekidaka(ix)
@@ -767,32 +750,33 @@ Module Module1
         '
         ' saiteiti saikouti backkettei
         '
-        yyy = 0
+        lowest = 0
         Dim x As Double, y2 As Integer
-        ' Every pass reads row 0, so this loop does no more than start yyy at the first row's low.
+        ' Every pass reads row 0, so this loop does no more than start lowest at the first row's
+        ' low.
         For x = 0 To dt_ttl
-            yyy = ds.Tables(0).Rows(0).Item(2)
-            If yyy Then
+            lowest = ds.Tables(0).Rows(0).Item(2)
+            If lowest Then
                 Exit For
             End If
         Next
         Dim Tcount As Integer = ds.Tables(0).Rows.Count
 
-        ' yyy drops to the smallest nonzero low and bbb, starting at 0, rises to the highest high
-        ' over the plotted rows.
+        ' lowest drops to the smallest nonzero low and highest, starting at 0, rises to the highest
+        ' high over the plotted rows.
         For y2 = 0 To Tcount - 1
-            If ds.Tables(0).Rows(y2).Item(2) <> 0 And yyy > ds.Tables(0).Rows(y2).Item(2) Then
-                yyy = ds.Tables(0).Rows(y2).Item(2)
+            If ds.Tables(0).Rows(y2).Item(2) <> 0 And lowest > ds.Tables(0).Rows(y2).Item(2) Then
+                lowest = ds.Tables(0).Rows(y2).Item(2)
             End If
-            If bbb < ds.Tables(0).Rows(y2).Item(1) Then
-                bbb = ds.Tables(0).Rows(y2).Item(1)
+            If highest < ds.Tables(0).Rows(y2).Item(1) Then
+                highest = ds.Tables(0).Rows(y2).Item(1)
             End If
         Next
         Form1.Chart1.Series.Clear()
         ' Titles are cleared again because the earlier Clear runs only for items 0 and 1.
         Form1.Chart1.Titles.Clear()
         Form1.Chart1.DataSource = ds
-        Form1.Chart1.Titles.Add(Mid(CStr(seqcode), 6, Len(seqcode) - 5))
+        Form1.Chart1.Titles.Add(Mid(seqcode, 6, Len(seqcode) - 5))
 
         '棒グラフを追加する
         Dim s0 As System.Windows.Forms.DataVisualization.Charting.Series = _
@@ -872,8 +856,8 @@ Module Module1
         ' rounded down. For example, a low of 1,234 and a high of 1,634 give a margin of 20 and a
         ' floor of 1,214, shown from 1,200. Floors below 100 are not rounded, and negative floors
         ' are clamped to 0.
-        backk = CInt(Int((bbb - yyy) / 20))
-        Dim dispkent As Integer = CInt(yyy - backk)
+        backk = CInt(Int((highest - lowest) / 20))
+        Dim dispkent As Integer = CInt(lowest - backk)
         If dispkent >= 1000 Then
             dispkent = Int(dispkent / 100) * 100
         ElseIf dispkent >= 100 Then
@@ -1115,7 +1099,7 @@ Module Module1
                 ix2 += 1
                 prc(ix2) = dt_owarine(ix)
                 mcode(ix2) = dt_meigara(ix)
-            ElseIf date1 > CStr(dt_date(ix)) Then
+            ElseIf date1 > dt_date(ix) Then
                 Exit For
             End If
         Next
@@ -1175,13 +1159,13 @@ Module Module1
 
     Public Sub workdays()
         dt_workdays.Clear()
-        Dim itane As String = ""
+        Dim remember As String = ""
         For ix = dt_ttl To 1 Step -1
             ' Only the previous row is compared, so a date splits into two entries if other dates
             ' come between its rows.
-            If itane <> dt_date(ix) Then
-                itane = dt_date(ix)
-                dt_workdays.Add(itane)
+            If remember <> dt_date(ix) Then
+                remember = dt_date(ix)
+                dt_workdays.Add(remember)
             End If
         Next
         For ix = 0 To dt_workdays.Count - 2
