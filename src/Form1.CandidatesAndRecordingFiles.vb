@@ -56,7 +56,7 @@ Partial Public Class Form1
 
     Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button15.Click
         Dim i As Integer
-        Dim i1 As String
+        Dim date1 As String
 
         If Event_sw <> 0 Then
             Exit Sub
@@ -64,14 +64,14 @@ Partial Public Class Form1
 
         ' Depends on the first 10 characters of the date's string form matching the text stored in
         ' dt_workdays.
-        i1 = Mid(DateTimePicker2.Value, 1, 10)
+        date1 = Mid(DateTimePicker2.Value, 1, 10)
         ' This scans from the newest workday down and jumps to the next later one. After the jump,
-        ' i1 holds a later day than any still to be scanned, so it moves only once. On the last
+        ' date1 holds a later day than any still to be scanned, so it moves only once. On the last
         ' workday nothing changes.
         For i = dt_workdays.Count - 1 To 0 Step -1
-            If i1 = dt_workdays(i) And Not i = dt_workdays.Count - 1 Then
-                i1 = dt_workdays(i + 1)
-                DateTimePicker2.Value = DateTime.Parse(i1)
+            If date1 = dt_workdays(i) And Not i = dt_workdays.Count - 1 Then
+                date1 = dt_workdays(i + 1)
+                DateTimePicker2.Value = DateTime.Parse(date1)
                 ListBox1_Click(ListBox1, e)
             End If
         Next
@@ -81,18 +81,18 @@ Partial Public Class Form1
 
     Private Sub Button16_Click(sender As Object, e As EventArgs) Handles Button16.Click
         Dim i As Integer
-        Dim i1 As String
+        Dim date1 As String
         If Event_sw <> 0 Then
             Exit Sub
         End If
 
-        i1 = Mid(DateTimePicker2.Value, 1, 10)
+        date1 = Mid(DateTimePicker2.Value, 1, 10)
         ' Same as Button15, but the scan runs upward and steps to the previous workday. On the
         ' first workday nothing changes.
         For i = 0 To dt_workdays.Count - 1
-            If i1 = dt_workdays(i) And Not i = 0 Then
-                i1 = dt_workdays(i - 1)
-                DateTimePicker2.Value = DateTime.Parse(i1)
+            If date1 = dt_workdays(i) And Not i = 0 Then
+                date1 = dt_workdays(i - 1)
+                DateTimePicker2.Value = DateTime.Parse(date1)
                 ListBox1_Click(ListBox1, e)
             End If
         Next
@@ -134,7 +134,6 @@ Partial Public Class Form1
         Dim hiniti As Integer
 
         Dim i As Integer
-        Dim j As Integer
         Dim idx As Double
 
         Dim pitchratio As Single
@@ -161,16 +160,8 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        j = ListBox1.Items.Count
-
-        Dim tgtrange1(j) As Single '最大値
-        Dim tgtrange2(j) As Single '最小値
-        Dim tgtrange3(j) As Single '直近値
-        Dim maxmin(j) As String
-
         ' Stock codes are used directly as array indexes, so every dt_meigara value must lie in 0
         ' to 10000. The output loop reads only 1 to 10000.
-        Dim startrange(10000) As Integer
         Dim maxrange(10000) As Single
         Dim minrange(10000) As Single
         Dim nowrange(10000) As Single
@@ -180,7 +171,8 @@ Partial Public Class Form1
         run_date = dt_date(dt_ttl)
         run_value = 0
         ' Only stocks with a row on the last date get a latest close here. Stocks absent that day
-        ' keep minrange at 0, the check at 204 never lowers it, and the test at 218 drops them.
+        ' keep minrange at 0, the minimum check below never lowers it, and the listing test drops
+        ' them.
         For idx = dt_ttl To 1 Step -1
             If dt_date(idx) = run_date Then
                 minrange(dt_meigara(idx)) = dt_owarine(idx)
@@ -221,7 +213,7 @@ Partial Public Class Form1
                 If ((maxrange(i) - minrange(i)) * pitchratio + minrange(i)) >= nowrange(i) Then
                     ' Each line is code, max, min, latest, separated by tabs.
                     ' ListBox3_SelectedIndexChanged and Button19 split on this layout.
-                    ListBox3.Items.Add((i & Chr(9) & maxrange(i).ToString("#,0") & Chr(9) & minrange(i).ToString("#,0") & Chr(9) & nowrange(i).ToString("#,0")))
+                    ListBox3.Items.Add(i & Chr(9) & maxrange(i).ToString("#,0") & Chr(9) & minrange(i).ToString("#,0") & Chr(9) & nowrange(i).ToString("#,0"))
                 End If
 
             End If
@@ -379,15 +371,15 @@ Partial Public Class Form1
         If maxjcode = 0 Then Exit Sub
 
         'listbox3の種類をソートし、名前を変えておく
-        Dim kaisiaaa1 As String()
+        Dim candidate As String()
 
-        Dim meigaraaaa1 As ArrayList = New ArrayList()
+        Dim candidates As ArrayList = New ArrayList()
 
         For i = 0 To maxjmeigara - 1
-            meigaraaaa1.Add(ListBox3.Items(i))
+            candidates.Add(ListBox3.Items(i))
         Next
-        meigaraaaa1.Add("END")
-        meigaraaaa1.Sort()
+        candidates.Add("END")
+        candidates.Sort()
 
         'codeの種類をソートし、名前を変えておく
         Dim codemeigara As ArrayList = New ArrayList()
@@ -415,17 +407,17 @@ Partial Public Class Form1
         ListBox3.Items.Clear()
         ' Both lists are sorted so that a single forward pass can pair them. A match moves both
         ' indexes forward. The loop stops before the last sorted entry of each list.
-        Do While i < meigaraaaa1.Count - 1 And i1 < codemeigara.Count - 1
-            kaisiaaa1 = Split(meigaraaaa1.Item(i), Chr(9))
-            ' Only the code field is tested for equality. The ordering tests at 410 and 412
-            ' compare the whole tab-joined line against the code.
-            If kaisiaaa1(0) = codemeigara.Item(i1) Then
-                ListBox3.Items.Add(meigaraaaa1.Item(i))
+        Do While i < candidates.Count - 1 And i1 < codemeigara.Count - 1
+            candidate = Split(candidates.Item(i), Chr(9))
+            ' Only the code field is tested for equality. The ordering tests below compare
+            ' the whole tab-joined line against the code.
+            If candidate(0) = codemeigara.Item(i1) Then
+                ListBox3.Items.Add(candidates.Item(i))
                 i += 1
                 i1 += 1
-            ElseIf meigaraaaa1.Item(i) > codemeigara.Item(i1) Then
+            ElseIf candidates.Item(i) > codemeigara.Item(i1) Then
                 i1 += 1
-            ElseIf meigaraaaa1.Item(i) < codemeigara.Item(i1) Then
+            ElseIf candidates.Item(i) < codemeigara.Item(i1) Then
                 i += 1
             End If
         Loop

@@ -270,13 +270,10 @@ Partial Public Class Form1
 
         '-------------------------------------------------- チャートクリック
         Dim hit_test As New HitTestResult
-        Dim chart_cnt, label_k, label_h, kubun As Integer
-        Dim start_price As Single
+        Dim chart_cnt, label_k, label_h, label_s As Integer
         hit_test = Chart1.HitTest(e.X, e.Y)
         Dim date_select, listview_select As String
         If hit_test.ChartElementType = ChartElementType.DataPoint Then
-            Dim dp As DataPoint = hit_test.Series.Points(hit_test.PointIndex)
-            start_price = dp.YValues(0)
             chart_cnt = hit_test.PointIndex
             date_select = dt_index(chart_cnt)
             '------------------------------------------------- easy Paste
@@ -316,7 +313,7 @@ Partial Public Class Form1
                         label_h = label_h + 1
                     End If
                     If dt_owarine(data_date_cnt) = dt_hajimene(data_date_cnt) Then
-                        kubun = kubun + 1
+                        label_s = label_s + 1
                     End If
                 ElseIf listview_key Then
                     listview_key = listview_key Or 2
@@ -324,7 +321,7 @@ Partial Public Class Form1
                 If listview_key = 3 Then Exit For
             Next
             Label16.Text = "No. of Items  Up:" + label_k.ToString + _
-                            "  Down:" + label_h.ToString + "  Same:" + kubun.ToString
+                            "  Down:" + label_h.ToString + "  Same:" + label_s.ToString
         End If
     End Sub
     '------------------------------------------------------ Text Event "K"
@@ -429,8 +426,8 @@ Partial Public Class Form1
         If e.Button = MouseButtons.Right Then
             ' A right click only counts inside the area between x 681–749 and y 551–579 of the
             ' form.
-            If Integer.Parse(e.X.ToString) > 680 And Integer.Parse(e.X.ToString) < 750 Then
-                If Integer.Parse(e.Y.ToString) > 550 And Integer.Parse(e.Y.ToString) < 580 Then
+            If e.X > 680 And e.X < 750 Then
+                If e.Y > 550 And e.Y < 580 Then
                     If Event_sw <> 0 Then
                         Exit Sub
                     End If
@@ -516,11 +513,11 @@ Partial Public Class Form1
         If ListBox1.Items.Count = 0 Then Exit Sub
         ' The fourth column of the first selected row is taken as the code; it is copied to the
         ' clipboard even when no list entry matches.
-        Dim check1 As String = ListView2.Items(Integer.Parse(ListView2.SelectedIndices(0).ToString)).SubItems(3).Text
+        Dim check1 As String = ListView2.Items(ListView2.SelectedIndices(0)).SubItems(3).Text
         Dim seeds() As String
         For i = 0 To ListBox1.Items.Count - 1
             seeds = Split(ListBox1.Items(i), vbTab)
-            If seeds(0).ToString = check1 Then
+            If seeds(0) = check1 Then
                 ListBox1.SelectedIndex = i
                 ListBox1_Click(ListBox1, e)
                 Exit For
@@ -584,7 +581,6 @@ Partial Public Class Form1
         If Event_sw <> 0 Then
             Exit Sub
         End If
-        Dim yyy As String
         Dim seeds() As String
         If ListBox1.SelectedIndex = -1 Then
             Label4.Text = "リストを選択してください"
@@ -592,8 +588,7 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        yyy = ListBox1.Items(ListBox1.SelectedIndex).ToString
-        seeds = yyy.Split(vbTab)
+        seeds = ListBox1.Items(ListBox1.SelectedIndex).ToString.Split(vbTab)
         '-------------------------------------------------- 現金取扱
         If Trim(TextBox4.Text) = "" Then
             Label4.Text = "数値が入力されていません"
@@ -645,7 +640,6 @@ Partial Public Class Form1
         If Event_sw <> 0 Then
             Exit Sub
         End If
-        Dim yyy As String
         Dim seeds() As String
         If ListBox1.SelectedIndex = -1 Then
             Label4.Text = "リストを選択してください"
@@ -653,8 +647,7 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        yyy = ListBox1.Items(ListBox1.SelectedIndex).ToString
-        seeds = yyy.Split(vbTab)
+        seeds = ListBox1.Items(ListBox1.SelectedIndex).ToString.Split(vbTab)
         '-------------------------------------------------- 現金取扱
         If Trim(TextBox4.Text) = "" Then
             Label4.Text = "数値が入力されていません"

@@ -15,13 +15,13 @@ Partial Public Class Form1
                 Dim adddata1 As String = Clipboard.GetText()
 
 
-                Dim st1 As Integer
+                Dim colcount As Integer
                 ' A heading followed by a blank line marks the layout with one row per line and
                 ' cells separated by spaces; without it each cell sits on its own line and is read
                 ' further down.
-                Dim aa1 As Integer = InStr(adddata1, "順位" & vbCrLf & vbCrLf) 'データの先頭を探す
-                If aa1 = 0 Then
-                    aa1 = InStr(adddata1, "コード" & vbCrLf & vbCrLf)
+                Dim headpos As Integer = InStr(adddata1, "順位" & vbCrLf & vbCrLf) 'データの先頭を探す
+                If headpos = 0 Then
+                    headpos = InStr(adddata1, "コード" & vbCrLf & vbCrLf)
                 End If
 
                 ' The branch is picked by whether 順位 appears anywhere in the paste, not only at
@@ -32,63 +32,63 @@ Partial Public Class Form1
 
                 Dim st() As String = Split(adddata1, vbCrLf)
 
-                Dim aa As Integer = 0 '数値有りの時の開始位置
-                Dim bb As Integer = 0 '見出し開始列数
-                Dim cc As Integer = 0
+                Dim num As Integer = 0 '数値有りの時の開始位置
+                Dim headcols As Integer = 0 '見出し開始列数
+                Dim stage As Integer = 0
 
                 ' InStr returns 0 when the text is missing, so any found position counts as True.
-                If aa1 Then
+                If headpos Then
                     If aa_jyun Then
                         '順位有りダイ3ソート用
                         For k As Integer = 0 To st.Length - 1
 
-                            If st(k).ToString = "順位" And cc = 0 Then
-                                cc = 1
-                                If cc = 1 Then  '1なら見出しが存在する
+                            If st(k) = "順位" And stage = 0 Then
+                                stage = 1
+                                If stage = 1 Then  '1なら見出しが存在する
                                     For kk As Integer = k To st.Length - 1 'k行目から最終行まで
                                         Dim ST2() As String = Split(st(kk), " ")
                                         ' IsNumeric also accepts decimals and values beyond the
                                         ' Integer range, which Integer.Parse rejects; those throw
                                         ' and end in the format message at the bottom.
                                         If IsNumeric(ST2(0)) Then
-                                            aa = Integer.Parse(ST2(0).ToString) '数値に変更する
+                                            num = Integer.Parse(ST2(0)) '数値に変更する
                                             ' Only a token whose text is as long as its parsed
                                             ' value starts the data, so a token such as "007" or
                                             ' "+5" is taken as a heading instead.
-                                            If Len(Trim(aa.ToString)) = Len(Trim(ST2(0).ToString)) Then  '数値のデータを数えて、新規データの開始行を探す
-                                                ' k now points at the first data line and cc is 2,
-                                                ' so the block below adds that line in this same
+                                            If Len(Trim(num.ToString)) = Len(Trim(ST2(0))) Then  '数値のデータを数えて、新規データの開始行を探す
+                                                ' k now points at the first data line and stage is
+                                                ' 2, so the block below adds that line in this same
                                                 ' pass.
                                                 k = kk
-                                                cc = 2
+                                                stage = 2
                                                 Exit For
                                             Else  '数値ですが、元データの見出し部項目が来た事
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             End If
                                         Else  '異常データ(アルファベット等)は全て見出しとみなす
 
                                             ' The headings named here get one column from this
-                                            ' Select and another from the check below, so bb
+                                            ' Select and another from the check below, so headcols
                                             ' counts two cells for each of them; 終値 gets the
                                             ' second column only when the paste has no かい離率.
-                                            Select Case st(kk).ToString
+                                            Select Case st(kk)
                                                 Case "取引値"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
                                                 Case "前日比"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
                                                 Case "終値"
                                                     If aa_kairi = 0 Then
                                                         ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                        bb = bb + 1
+                                                        headcols = headcols + 1
                                                     End If
 
                                             End Select
-                                            If st(kk).ToString <> "" Then
+                                            If st(kk) <> "" Then
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             End If
                                         End If
                                     Next
@@ -96,20 +96,20 @@ Partial Public Class Form1
                             End If
 
                             '2回目用(都度)
-                            If Not st(k).ToString = "順位" And cc = 2 Then
+                            If Not st(k) = "順位" And stage = 2 Then
                                 Dim data1() As String = Split(st(k), " ")
                                 '見出し有の時の最終行の判定
-                                If data1(0).ToString = "" Then
-                                    st1 = ListView1.Columns.Count '見出しの項目数
-                                    ' Nothing to trim when no columns beyond bb exist.
-                                    If st1 <= bb Then
+                                If data1(0) = "" Then
+                                    colcount = ListView1.Columns.Count '見出しの項目数
+                                    ' Nothing to trim when no columns beyond headcols exist.
+                                    If colcount <= headcols Then
                                         Exit For
                                     End If
-                                    For i As Integer = bb To st1 - 1
-                                        ' Removing at index bb each time keeps the first bb
-                                        ' columns, which are the older ones when an earlier paste
-                                        ' left columns in the list.
-                                        ListView1.Columns.RemoveAt(bb)
+                                    For i As Integer = headcols To colcount - 1
+                                        ' Removing at index headcols each time keeps the first
+                                        ' headcols columns, which are the older ones when an
+                                        ' earlier paste left columns in the list.
+                                        ListView1.Columns.RemoveAt(headcols)
                                     Next
                                     Exit For
                                 Else
@@ -123,46 +123,46 @@ Partial Public Class Form1
 
                             ' Same parsing as the 順位 branch, with the two year high and low
                             ' headings also taking a second column.
-                            If st(k).ToString = "コード" And cc = 0 Then
-                                cc = 1
-                                If cc = 1 Then  '1なら見出しが存在する
+                            If st(k) = "コード" And stage = 0 Then
+                                stage = 1
+                                If stage = 1 Then  '1なら見出しが存在する
                                     For kk As Integer = k To st.Length - 1 'k行目から最終行まで
                                         Dim ST2() As String = Split(st(kk), " ")
                                         If IsNumeric(ST2(0)) Then
-                                            aa = Integer.Parse(ST2(0).ToString) '数値に変更する
-                                            If Len(Trim(aa.ToString)) = Len(Trim(ST2(0).ToString)) Then  '数値のデータを数えて、新規データの開始行を探す
+                                            num = Integer.Parse(ST2(0)) '数値に変更する
+                                            If Len(Trim(num.ToString)) = Len(Trim(ST2(0))) Then  '数値のデータを数えて、新規データの開始行を探す
                                                 k = kk
-                                                cc = 2
+                                                stage = 2
                                                 Exit For
                                             Else  '数値ですが、元データの見出し部項目が来た事
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             End If
                                         Else  '異常データ(アルファベット等)は全て見出しとみなす
 
-                                            Select Case st(kk).ToString
+                                            Select Case st(kk)
                                                 Case "取引値"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
                                                 Case "前日比"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
                                                 Case "終値"
                                                     If aa_kairi = 0 Then
                                                         ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                        bb = bb + 1
+                                                        headcols = headcols + 1
                                                     End If
                                                 Case "前営業日までの年初来高値"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
                                                 Case "前営業日までの年初来安値"
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
 
                                             End Select
-                                            If st(kk).ToString <> "" Then
+                                            If st(kk) <> "" Then
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             End If
                                         End If
                                     Next
@@ -170,16 +170,16 @@ Partial Public Class Form1
                             End If
 
                             '2回目用(都度)
-                            If Not st(k).ToString = "コード" And cc = 2 Then
+                            If Not st(k) = "コード" And stage = 2 Then
                                 Dim data1() As String = Split(st(k), " ")
                                 '見出し有の時の最終行の判定
-                                If data1(0).ToString = "" Then
-                                    st1 = ListView1.Columns.Count '見出しの項目数
-                                    If st1 <= bb Then
+                                If data1(0) = "" Then
+                                    colcount = ListView1.Columns.Count '見出しの項目数
+                                    If colcount <= headcols Then
                                         Exit For
                                     End If
-                                    For i As Integer = bb To st1 - 1
-                                        ListView1.Columns.RemoveAt(bb)
+                                    For i As Integer = headcols To colcount - 1
+                                        ListView1.Columns.RemoveAt(headcols)
                                     Next
                                     Exit For
                                 Else
@@ -194,9 +194,9 @@ Partial Public Class Form1
                         ' -2 sizes each column to the width of its heading.
                         column.Width = -2
                     Next
-                    ' aa1 is nonzero here, so this always returns, and the per-cell parsing below
-                    ' runs only when no heading is followed by a blank line.
-                    If aa1 Then
+                    ' headpos is nonzero here, so this always returns, and the per-cell parsing
+                    ' below runs only when no heading is followed by a blank line.
+                    If headpos Then
                         Exit Sub
                     End If
                 End If
@@ -204,33 +204,33 @@ Partial Public Class Form1
                 If aa_jyun Then
                     For k As Integer = 0 To st.Length - 1
 
-                        If st(k).ToString = "順位" And cc = 0 Then
-                            cc = 1
-                            If cc = 1 Then  '1なら見出しが存在する
+                        If st(k) = "順位" And stage = 0 Then
+                            stage = 1
+                            If stage = 1 Then  '1なら見出しが存在する
                                 For kk As Integer = k To st.Length - 1 'k行目から最終行まで
 
                                     If IsNumeric(st(kk)) Then
-                                        aa = Integer.Parse(st(kk).ToString) '数値に変更する
-                                        If Len(Trim(aa.ToString)) = Len(Trim(st(kk).ToString)) Then  '数値のデータを数えて、新規データの開始行を探す
+                                        num = Integer.Parse(st(kk)) '数値に変更する
+                                        If Len(Trim(num.ToString)) = Len(Trim(st(kk))) Then  '数値のデータを数えて、新規データの開始行を探す
                                             k = kk
-                                            cc = 2
+                                            stage = 2
                                             Exit For
                                         Else  '数値ですが、元データの見出し部項目が来た事
                                             ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                            bb = bb + 1
+                                            headcols = headcols + 1
                                         End If
                                     Else
-                                        Select Case st(kk).ToString
+                                        Select Case st(kk)
                                             Case "取引値"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             Case "前日比"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             Case "終値"
                                                 If aa_kairi = 0 Then
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
 
                                                 End If
                                         End Select
@@ -238,38 +238,38 @@ Partial Public Class Form1
                                         ' a column, unlike the one-row-per-line branch, which
                                         ' skips empty headings.
                                         ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                        bb = bb + 1
+                                        headcols = headcols + 1
                                     End If
                                 Next
                             End If
                         End If
                         '2回目用(都度)
-                        If Not st(k).ToString = "順位" And cc = 2 Then
-                            ' Sized bb+1, so the last element stays Nothing and only the first bb
-                            ' cells are filled.
-                            Dim data1(bb) As String
-                            For j As Integer = 0 To bb - 1
-                                ' Needs bb more lines after k; a paste cut off mid-row throws here
-                                ' and ends in the format message.
+                        If Not st(k) = "順位" And stage = 2 Then
+                            ' Sized headcols+1, so the last element stays Nothing and only the first
+                            ' headcols cells are filled.
+                            Dim data1(headcols) As String
+                            For j As Integer = 0 To headcols - 1
+                                ' Needs headcols more lines after k; a paste cut off mid-row throws
+                                ' here and ends in the format message.
                                 data1(j) = st(k + j)
                             Next
 
                             ListView1.Items.Add(New ListViewItem(data1))
 
                             ' Moves k to the row's last cell so that Next lands on the first cell
-                            ' of the following row; with bb = 5, a row starting at 10 ends at 14
-                            ' and the next starts at 15.
-                            k = k + bb - 1
+                            ' of the following row; with headcols = 5, a row starting at 10 ends at
+                            ' 14 and the next starts at 15.
+                            k = k + headcols - 1
                         End If
 
                         ' A repeated heading line after the rows ends the table.
-                        If st(k).ToString = "順位" And cc = 2 Then
-                            st1 = ListView1.Columns.Count '見出しの項目数
-                            If st1 <= bb Then
+                        If st(k) = "順位" And stage = 2 Then
+                            colcount = ListView1.Columns.Count '見出しの項目数
+                            If colcount <= headcols Then
                                 Exit For
                             End If
-                            For i As Integer = bb To st1 - 1
-                                ListView1.Columns.RemoveAt(bb)
+                            For i As Integer = headcols To colcount - 1
+                                ListView1.Columns.RemoveAt(headcols)
                             Next
                             Exit For
                         End If
@@ -280,69 +280,69 @@ Partial Public Class Form1
                 Else  '順位付で無い
                     For k As Integer = 0 To st.Length - 1
 
-                        If st(k).ToString = "コード" And cc = 0 Then
-                            cc = 1
-                            If cc = 1 Then  '1なら見出しが存在する
+                        If st(k) = "コード" And stage = 0 Then
+                            stage = 1
+                            If stage = 1 Then  '1なら見出しが存在する
                                 For kk As Integer = k To st.Length - 1 'k行目から最終行まで
 
                                     If IsNumeric(st(kk)) Then
-                                        aa = Integer.Parse(st(kk).ToString) '数値に変更する
-                                        If Len(Trim(aa.ToString)) = Len(Trim(st(kk).ToString)) Then  '数値のデータを数えて、新規データの開始行を探す
+                                        num = Integer.Parse(st(kk)) '数値に変更する
+                                        If Len(Trim(num.ToString)) = Len(Trim(st(kk))) Then  '数値のデータを数えて、新規データの開始行を探す
                                             k = kk
-                                            cc = 2
+                                            stage = 2
                                             Exit For
                                         Else  '数値ですが、元データの見出し部項目が来た事
                                             ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                            bb = bb + 1
+                                            headcols = headcols + 1
                                         End If
                                     Else
-                                        Select Case st(kk).ToString
+                                        Select Case st(kk)
                                             Case "取引値"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             Case "前日比"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             Case "終値"
                                                 If aa_kairi = 0 Then
                                                     ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                    bb = bb + 1
+                                                    headcols = headcols + 1
 
                                                 End If
                                             Case "前営業日までの年初来高値"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                             Case "前営業日までの年初来安値"
                                                 ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                                bb = bb + 1
+                                                headcols = headcols + 1
                                         End Select
                                         ' As in the 順位 branch, every non-numeric line adds a
                                         ' column here, empty ones included.
                                         ListView1.Columns.Add(st(kk), 100, HorizontalAlignment.Left)
-                                        bb = bb + 1
+                                        headcols = headcols + 1
                                     End If
                                 Next
                             End If
                         End If
                         '2回目用(都度)
-                        If Not st(k).ToString = "コード" And cc = 2 Then
-                            Dim data1(bb) As String
-                            For j As Integer = 0 To bb - 1
+                        If Not st(k) = "コード" And stage = 2 Then
+                            Dim data1(headcols) As String
+                            For j As Integer = 0 To headcols - 1
                                 data1(j) = st(k + j)
                             Next
 
                             ListView1.Items.Add(New ListViewItem(data1))
 
-                            k = k + bb - 1
+                            k = k + headcols - 1
                         End If
 
-                        If st(k).ToString = "コード" And cc = 2 Then
-                            st1 = ListView1.Columns.Count '見出しの項目数
-                            If st1 <= bb Then
+                        If st(k) = "コード" And stage = 2 Then
+                            colcount = ListView1.Columns.Count '見出しの項目数
+                            If colcount <= headcols Then
                                 Exit For
                             End If
-                            For i As Integer = bb To st1 - 1
-                                ListView1.Columns.RemoveAt(bb)
+                            For i As Integer = headcols To colcount - 1
+                                ListView1.Columns.RemoveAt(headcols)
                             Next
                             Exit For
                         End If
@@ -473,7 +473,7 @@ Partial Public Class Form1
             msg_read = LineInput(filein1)
             Dim abc() As String = Split(msg_read, vbTab)
             For ii As Integer = 0 To abc.Length - 1
-                ListView1.Columns.Add(abc(ii).ToString, 100, HorizontalAlignment.Left)
+                ListView1.Columns.Add(abc(ii), 100, HorizontalAlignment.Left)
             Next
 
             'View 2行目
@@ -504,9 +504,9 @@ Partial Public Class Form1
         ' With nothing selected in ListBox1, the suggested name has no code.
         Dim meigara As String = ListBox1.SelectedItem
         Dim meigara1() As String = Split(meigara, vbTab)
-        Dim filename As String
+        Dim msg1 As String
 
-        filename = ""
+        msg1 = ""
         Dim path As String = Application.StartupPath
 
         If Not System.IO.Directory.Exists(path + "\data") Then
@@ -534,21 +534,21 @@ Partial Public Class Form1
 
 
             For i As Integer = 0 To ListView3.Columns.Count - 1
-                filename = filename + ListView3.Columns(i).Text + vbTab
+                msg1 = msg1 + ListView3.Columns(i).Text + vbTab
             Next
-            ' filename is reused as the line buffer for the export; ListView3 always has its columns.
-            filename = Mid(filename, 1, Len(filename) - 1)
-            PrintLine(foutid, filename)
+            ' Drops the trailing tab; ListView3 always has its columns.
+            msg1 = Mid(msg1, 1, Len(msg1) - 1)
+            PrintLine(foutid, msg1)
 
             For j As Integer = 0 To ListView3.Items.Count - 1    'ListView3.Items.Count は　ListView3に登録されている行数
-                filename = ""
+                msg1 = ""
                 For k As Integer = 0 To ListView3.Columns.Count - 1
                     'ListView3.Items(j).SubItems(k).Text --->> j行のk列を参照する
-                    filename = filename + ListView3.Items(j).SubItems(k).Text + vbTab
+                    msg1 = msg1 + ListView3.Items(j).SubItems(k).Text + vbTab
                 Next
-                filename = Mid(filename, 1, Len(filename) - 1) ' vbTabを外す
+                msg1 = Mid(msg1, 1, Len(msg1) - 1) ' vbTabを外す
                 'データを書き込む
-                PrintLine(foutid, filename)
+                PrintLine(foutid, msg1)
             Next
 
             '開いたファイルを閉じる
@@ -645,11 +645,6 @@ Partial Public Class Form1
         Dim foutid As Integer
 
         Dim sfd As SaveFileDialog
-        Dim meigara As String = ListBox1.SelectedItem
-        Dim meigara1() As String = Split(meigara, vbTab)
-        Dim filename As String
-
-        filename = ""
         Dim path As String = Application.StartupPath
 
         If Not System.IO.Directory.Exists(path + "\data") Then

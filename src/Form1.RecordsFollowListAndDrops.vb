@@ -15,7 +15,7 @@ Partial Public Class Form1
         If e.KeyCode = Keys.Delete Then
             ' With no row selected, Delete does nothing.
             If ListView2.SelectedIndices.Count = 0 Then Exit Sub
-            idx = Integer.Parse(ListView2.SelectedIndices.Item(0).ToString)
+            idx = ListView2.SelectedIndices(0)
             ' The view lists the records newest first, all of them or only those of one kind, so
             ' the selected row is the record of its kind with as many rows of that kind above it.
             Dim kind As String = ListView2.Items(idx).Text
@@ -75,23 +75,23 @@ Partial Public Class Form1
         Dim temp4() As String
         Dim temp5() As String
         Dim temp_idx() As Integer
-        Dim sella As Integer
+        Dim rec_count As Integer
 
         If File.Exists(file_record) = False Then
             Exit Sub
         End If
-        sella = rc_keitai.Count
+        rec_count = rc_keitai.Count
         '降順を昇順にして、日付もソートする配列数をえる
-        ReDim temp0(sella)
-        ReDim temp1(sella)
-        ReDim temp2(sella)
-        ReDim temp3(sella)
-        ReDim temp4(sella)
-        ReDim temp5(sella)
-        ReDim temp_idx(sella)
+        ReDim temp0(rec_count)
+        ReDim temp1(rec_count)
+        ReDim temp2(rec_count)
+        ReDim temp3(rec_count)
+        ReDim temp4(rec_count)
+        ReDim temp5(rec_count)
+        ReDim temp_idx(rec_count)
         ' The arrays are filled from index 1, not 0, because dt_sort2 is given the range 1 to
-        ' sella, so each array needs sella + 1 slots.
-        For rec_idx = 0 To sella - 1
+        ' rec_count, so each array needs rec_count + 1 slots.
+        For rec_idx = 0 To rec_count - 1
             temp0(rec_idx + 1) = rc_keitai.Item(rec_idx)
             temp1(rec_idx + 1) = rc_date.Item(rec_idx)
             temp2(rec_idx + 1) = rc_meigara.Item(rec_idx)
@@ -105,9 +105,9 @@ Partial Public Class Form1
         ' The loop below relies on dt_sort2 reordering temp1 in place and moving temp_idx along
         ' with it. For example, with three rows where row 3 has the earliest date, temp_idx(1)
         ' becomes 3, and rc_keitai(0) takes temp0(3).
-        dt_sort2(temp1, temp_idx, 1, sella)
+        dt_sort2(temp1, temp_idx, 1, rec_count)
 
-        For idx2 = 0 To sella - 1
+        For idx2 = 0 To rec_count - 1
             rc_keitai.Item(idx2) = temp0(temp_idx(idx2 + 1))
             ' The date is read straight from the sorted temp1; the other fields are gathered
             ' through temp_idx because their arrays were never reordered.
@@ -261,7 +261,7 @@ Partial Public Class Form1
             ' read_file handles a file only when it is over 1,000,000 bytes and nothing is loaded
             ' yet; every other file goes through dailydata.
             If FileSize > 1000000 And dt_ttl = 0 Then
-                read_file((csvlist(idx)))
+                read_file(csvlist(idx))
             Else
                 dailydata(csvlist(idx))
             End If
@@ -336,8 +336,8 @@ Partial Public Class Form1
                 Exit For
             End If
         Next
-        stocks = ListView1.Items(Integer.Parse(ListView1.SelectedIndices.Item(0).ToString)).SubItems(codecol).Text
-        keitai = ListView1.Items(Integer.Parse(ListView1.SelectedIndices.Item(0).ToString)).SubItems(codecol + 1).Text
+        stocks = ListView1.Items(ListView1.SelectedIndices(0)).SubItems(codecol).Text
+        keitai = ListView1.Items(ListView1.SelectedIndices(0)).SubItems(codecol + 1).Text
         ' A market name outside these four leaves ComboBox4 unchanged.
         Select Case keitai
             Case "東証1部"
@@ -354,7 +354,7 @@ Partial Public Class Form1
         itemsel = ListBox1.SelectedIndex
         For idx2 = 0 To ListBox1.Items.Count - 1
             temp1 = Split(ListBox1.Items.Item(idx2), Chr(9))
-            If temp1(0).ToString = stocks Then
+            If temp1(0) = stocks Then
                 ListBox1.SelectedIndex = idx2
                 itemflag = 1
                 ListBox1_Click(ListBox1, e)

@@ -231,7 +231,7 @@ Partial Public Class Form1
                 drawgraph()
 
                 ' Puts the security code on the clipboard for pasting elsewhere.
-                Clipboard.SetText(arr(0).ToString)
+                Clipboard.SetText(arr(0))
 
             End If
 
