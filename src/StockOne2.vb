@@ -420,7 +420,7 @@ jump1:
         Dim sp() As String
 
         ' Event_sw is 1 while a batch run is in progress.
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If ListBox2.Items.Count = 0 Then Exit Sub
         If ListBox2.SelectedIndex = -1 Then Exit Sub
 
@@ -431,7 +431,7 @@ jump1:
             Case 0 To 1000
                 Dim c2 As Integer, c_max As Integer, c3 As Integer
                 Dim dt_add1 As ArrayList
-                Dim filename(5) As String
+                Dim fields(5) As String
                 Dim filenumber As Integer
                 ListView1.Clear()
                 c2 = 0 : c_max = 0 : c3 = 0
@@ -440,15 +440,15 @@ jump1:
                     FileOpen(filenumber, sp(2) & "\" & sp(1), OpenMode.Input)
                     ' The header line gives the column titles. Each line needs at least five comma
                     ' fields; otherwise the index error lands in the Catch below.
-                    filename = LineInput(filenumber).ToString.Split(","c)
+                    fields = LineInput(filenumber).Split(","c)
 
                     ListView1.Columns.Add("No.", 100, HorizontalAlignment.Right)
-                    ListView1.Columns.Add(filename(0).ToString, 100, HorizontalAlignment.Center)
+                    ListView1.Columns.Add(fields(0), 100, HorizontalAlignment.Center)
                     ListView1.Columns.Add("File", 100, HorizontalAlignment.Right)
-                    ListView1.Columns.Add(filename(1).ToString, 100, HorizontalAlignment.Right)
-                    ListView1.Columns.Add(filename(2).ToString, 100, HorizontalAlignment.Right)
-                    ListView1.Columns.Add(filename(3).ToString, 100, HorizontalAlignment.Right)
-                    ListView1.Columns.Add(filename(4).ToString, 100, HorizontalAlignment.Right)
+                    ListView1.Columns.Add(fields(1), 100, HorizontalAlignment.Right)
+                    ListView1.Columns.Add(fields(2), 100, HorizontalAlignment.Right)
+                    ListView1.Columns.Add(fields(3), 100, HorizontalAlignment.Right)
+                    ListView1.Columns.Add(fields(4), 100, HorizontalAlignment.Right)
                     ListView1.Columns.Add(" ")
 
                     dt_add1 = New ArrayList
@@ -457,21 +457,21 @@ jump1:
                         dt_add1.Add(LineInput(filenumber))
                     End While
                     FileClose(filenumber)
-                    Dim filename2() As String
+                    Dim cells() As String
                     ' Only the last file_days lines are shown. Inserting at 0 reverses file order,
                     ' so the last line of the file becomes the top row. The No. column keeps the
                     ' 0-based line index after the header.
                     If c_max > Integer.Parse(file_days) Then
                         For c2 = dt_add1.Count - Integer.Parse(file_days) To dt_add1.Count - 1
-                            filename = Split(dt_add1(c2), ",")
-                            filename2 = {c2.ToString, filename(0), sp(1), filename(1), filename(2), filename(3), filename(4)}
-                            ListView1.Items.Insert(0, New ListViewItem(filename2))
+                            fields = Split(dt_add1(c2), ",")
+                            cells = {c2.ToString, fields(0), sp(1), fields(1), fields(2), fields(3), fields(4)}
+                            ListView1.Items.Insert(0, New ListViewItem(cells))
                         Next
                     Else
                         For c2 = 0 To dt_add1.Count - 1
-                            filename = Split(dt_add1(c2), ",")
-                            filename2 = {c2.ToString, filename(0), sp(1), filename(1), filename(2), filename(3), filename(4)}
-                            ListView1.Items.Insert(0, New ListViewItem(filename2))
+                            fields = Split(dt_add1(c2), ",")
+                            cells = {c2.ToString, fields(0), sp(1), fields(1), fields(2), fields(3), fields(4)}
+                            ListView1.Items.Insert(0, New ListViewItem(cells))
                         Next
                     End If
                 Catch ex As Exception
@@ -480,14 +480,12 @@ jump1:
                     Exit Sub
                 End Try
             Case Else
-                Dim [cint] As Integer
+                Dim rowno As Integer
                 Dim cnt As Double
                 ListView1.Clear()
                 If dt_ttl = 0 Then Exit Sub
                 Dim meigara As Integer
-                Dim data_tax() As String
-                data_tax = Split(ListBox2.Items(ListBox2.SelectedIndex), vbTab)
-                meigara = Integer.Parse(data_tax(0))
+                meigara = Integer.Parse(sp(0))
                 ListView1.Items.Clear()
                 ListView1.Columns.Add(Form1.ListView3.Columns(0).Text, 100, HorizontalAlignment.Right)
                 ListView1.Columns.Add(Form1.ListView3.Columns(1).Text, 100, HorizontalAlignment.Center)
@@ -497,14 +495,14 @@ jump1:
                 ListView1.Columns.Add(Form1.ListView3.Columns(6).Text, 100, HorizontalAlignment.Right)
                 ListView1.Columns.Add(Form1.ListView3.Columns(7).Text, 100, HorizontalAlignment.Right)
                 ListView1.Columns.Add(" ")
-                [cint] = 0
+                rowno = 0
                 For cnt = dt_ttl To 1 Step -1
                     If dt_meigara(cnt) = meigara Then
-                        [cint] = [cint] + 1
+                        rowno = rowno + 1
                         ' A zero price formats as an empty cell under "#,###"; drawgraph2 reads
                         ' that back as 0.
-                        Dim mmc As String() = {[cint].ToString, dt_date(cnt), CStr(dt_meigara(cnt)), dt_hajimene(cnt).ToString("#,###"), dt_takane(cnt).ToString("#,###"), dt_yasune(cnt).ToString("#,###"), dt_owarine(cnt).ToString("#,###")}
-                        ListView1.Items.Add(New ListViewItem(mmc))
+                        Dim cells As String() = {rowno.ToString, dt_date(cnt), CStr(dt_meigara(cnt)), dt_hajimene(cnt).ToString("#,###"), dt_takane(cnt).ToString("#,###"), dt_yasune(cnt).ToString("#,###"), dt_owarine(cnt).ToString("#,###")}
+                        ListView1.Items.Add(New ListViewItem(cells))
                     End If
                 Next
 
@@ -521,13 +519,13 @@ jump1:
 
     Private Sub ListBox2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ListBox2.DragDrop
         Dim file1() As String
-        Dim extention As String
+        Dim extension As String
         file1 = e.Data.GetData("FileDrop", False)
-        extention = ""
+        extension = ""
         For c As Integer = 0 To file1.Length - 1
             ' Takes the last four characters, lowercased, so ".CSV" also passes.
-            extention = LCase(Strings.Right(file1(c), 4))
-            If extention = ".csv" Then
+            extension = LCase(Strings.Right(file1(c), 4))
+            If extension = ".csv" Then
                 ' Each CSV entry is "code<TAB>file name<TAB>folder", the layout ListBox2_Click
                 ' splits. The code is the file's position in this drop, from 0001, so separate
                 ' drops reuse the same codes. Non-CSV files are skipped but still use up a number.
@@ -548,14 +546,10 @@ jump1:
     Private Sub Chart1_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Chart1.MouseClick
         Dim hit_result As New HitTestResult
         hit_result = Chart1.HitTest(e.X, e.Y)
-        Dim dataPoint_Chart As DataVisualization.Charting.DataPoint
-        Dim value As Single
         Dim hitTest_Index As Integer
         Dim hitTestResult_str As String
         Dim str_value As String
         If hit_result.ChartElementType = ChartElementType.DataPoint Then
-            dataPoint_Chart = hit_result.Series.Points(hit_result.PointIndex)
-            value = dataPoint_Chart.YValues(0)
             hitTest_Index = hit_result.PointIndex
             ' dt_index2 holds the full date of each chart row in the order rows were added, so the
             ' point index maps straight to its date. The date put on the clipboard is the form
@@ -585,7 +579,7 @@ jump1:
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim c As Integer, in1 As Integer
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If Form1.ListBox1.SelectedIndex = -1 Then Exit Sub
         in1 = Form1.ListBox1.SelectedIndex
         ListBox2.Items.Clear()
@@ -599,7 +593,7 @@ jump1:
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim in1 As String
         Dim c As Integer
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If Form1.ListView1.Items.Count = 0 Then Exit Sub
         in1 = Form1.ListView1.Columns(0).Text
         Dim out1 As String
@@ -621,16 +615,16 @@ jump1:
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim in2 As Integer, score As Integer
+        Dim in2 As Integer, datasize As Integer
 
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If ListBox1.SelectedIndex = -1 Then Exit Sub
         If ListBox2.SelectedIndex = -1 Then Exit Sub
         in2 = ListBox2.SelectedIndex
         Dim sp() As String
         sp = Split(ListBox2.Items(in2), vbTab)
         ' "Over" takes every loaded date, as in Form1.
-        score = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
+        datasize = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
 
         ' Codes below 1000 are CSV entries and are refused here. The batch takes only codes above
         ' 1000.
@@ -638,11 +632,11 @@ jump1:
             MsgBox("株のデーター以外は、対象外にしています")
             Exit Sub
         End If
-        Dim zzz As Single
-        zzz = dt_sigma(score, Integer.Parse(sp(0)), 1)
-        Label1.Text = "相関　： " & zzz.ToString(" #.000")
+        Dim correlation As Single
+        correlation = dt_sigma(datasize, Integer.Parse(sp(0)), 1)
+        Label1.Text = "相関　： " & correlation.ToString(" #.000")
         ' The second label shows r squared as a percent, e.g. r = 0.8 gives 64.0%.
-        Label2.Text = "寄与率： " & (zzz * zzz).ToString("###.0%")
+        Label2.Text = "寄与率： " & (correlation * correlation).ToString("###.0%")
 
     End Sub
     ''' <summary>
@@ -770,7 +764,7 @@ jump1:
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
         Dim index As Integer
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If Form1.ListBox4.SelectedIndex = -1 Then Exit Sub
         If Form1.ListBox4.Items.Count = 0 Then Exit Sub
         ListBox2.Items.Clear()
@@ -786,10 +780,10 @@ jump1:
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         If ListBox1.SelectedIndex = -1 Then Exit Sub
 
-        Dim c As Integer, in2 As Integer, score As Integer, filleNo As Integer
+        Dim c As Integer, in2 As Integer, datasize As Integer, filenumber As Integer
 
         in2 = ListBox2.SelectedIndex
-        score = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
+        datasize = If(Form1.ComboBox1.SelectedItem = "Over", dt_workdays.Count, Integer.Parse(Form1.ComboBox1.SelectedItem))
 
         Button6.Enabled = False : Button8.Enabled = True : canceled = False
         ' Event_sw = 1 makes the other handlers return at once while DoEvents below lets clicks
@@ -800,13 +794,13 @@ jump1:
         ProgressBar1.Value = 0
         ProgressBar1.Visible = True
 
-        filleNo = FreeFile()
+        filenumber = FreeFile()
         ' StockCorrelation.txt in the working directory gets a header with the window size, one
         ' line per stock code above 1000, and an End line. Reopening the file for each line keeps
         ' written results on disk if the run is cancelled.
-        FileOpen(filleNo, "StockCorrelation.txt", OpenMode.Append)
-        PrintLine(filleNo, "Data: " & score & vbTab & Date.Now.ToString)
-        FileClose(filleNo)
+        FileOpen(filenumber, "StockCorrelation.txt", OpenMode.Append)
+        PrintLine(filenumber, "Data: " & datasize & vbTab & Date.Now.ToString)
+        FileClose(filenumber)
 
         For c = 0 To ListBox2.Items.Count - 1
             'processing Events (full)
@@ -815,7 +809,7 @@ jump1:
             ' first.
             If canceled Then
                 System.Windows.Forms.MessageBox.Show(Me, "処理を中止します")
-                FileClose(filleNo)
+                FileClose(filenumber)
                 Exit For
             End If
 
@@ -823,19 +817,19 @@ jump1:
             Dim sigma As Single
             sp = Split(ListBox2.Items(c), vbTab)
             If Integer.Parse(sp(0)) > 1000 Then
-                sigma = dt_sigma(score, Integer.Parse(sp(0)), 0)
-                filleNo = FreeFile()
-                FileOpen(filleNo, "StockCorrelation.txt", OpenMode.Append)
-                PrintLine(filleNo, sp(0) & vbTab & sp(1) & vbTab & sigma.ToString("#.000"))
-                FileClose(filleNo)
+                sigma = dt_sigma(datasize, Integer.Parse(sp(0)), 0)
+                filenumber = FreeFile()
+                FileOpen(filenumber, "StockCorrelation.txt", OpenMode.Append)
+                PrintLine(filenumber, sp(0) & vbTab & sp(1) & vbTab & sigma.ToString("#.000"))
+                FileClose(filenumber)
             End If
             ' Set after each item, so Value tops out at Count - 1.
             ProgressBar1.Value = c
         Next
-        filleNo = FreeFile()
-        FileOpen(filleNo, "StockCorrelation.txt", OpenMode.Append)
-        PrintLine(filleNo, "End" & vbTab & Date.Now.ToString)
-        FileClose(filleNo)
+        filenumber = FreeFile()
+        FileOpen(filenumber, "StockCorrelation.txt", OpenMode.Append)
+        PrintLine(filenumber, "End" & vbTab & Date.Now.ToString)
+        FileClose(filenumber)
         ProgressBar1.Visible = False
         Button6.Enabled = True : Button8.Enabled = False
         Event_sw = 0
@@ -847,7 +841,7 @@ jump1:
 
     Private Sub ListBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.Click
 
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
         If ListBox1.Items.Count = 0 Then Exit Sub
         If ListBox1.SelectedIndex = -1 Then Exit Sub
         drawgraph2(1)
@@ -908,7 +902,7 @@ jump1:
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        If Global.Stock1.Module1.Event_sw <> 0 Then Exit Sub
+        If Event_sw <> 0 Then Exit Sub
 
         If ListBox2.SelectedIndex = -1 Then
             MsgBox("銘柄が選択されていません")
@@ -944,28 +938,28 @@ jump1:
             MsgBox("株のデーター以外は、対象外にしています")
             Exit Sub
         End If
-        Dim zzz() As Single
+        Dim stats() As Single
 
-        zzz = dt_sigma2(Button3.Text, Button9.Text, CInt(sp(0)))
+        stats = dt_sigma2(Button3.Text, Button9.Text, CInt(sp(0)))
         ListView2.Clear()
-        ListView2.Columns.Add(zzz(2).ToString & "日")
+        ListView2.Columns.Add(stats(2).ToString & "日")
         ListView2.Columns.Add("上限値", 100, HorizontalAlignment.Right)
         ListView2.Columns.Add("下限値", 100, HorizontalAlignment.Right)
         Dim sp2(2) As String
         ' Bands are centred on the last close, not the mean. A last close of 1000 with σ 50 gives
         ' 1050/950, 1100/900 and 1150/850. Int(x + 0.5) rounds halves up.
-        sp2(0) = "68%" : sp2(1) = Int((zzz(3) + zzz(1)) + 0.5).ToString : sp2(2) = Int((zzz(3) - zzz(1)) + 0.5).ToString
+        sp2(0) = "68%" : sp2(1) = Int((stats(3) + stats(1)) + 0.5).ToString : sp2(2) = Int((stats(3) - stats(1)) + 0.5).ToString
         ListView2.Items.Add(New ListViewItem(sp2))
-        sp2(0) = "95%" : sp2(1) = Int((zzz(3) + 2 * zzz(1)) + 0.5).ToString : sp2(2) = Int((zzz(3) - 2 * zzz(1)) + 0.5).ToString
+        sp2(0) = "95%" : sp2(1) = Int((stats(3) + 2 * stats(1)) + 0.5).ToString : sp2(2) = Int((stats(3) - 2 * stats(1)) + 0.5).ToString
         ListView2.Items.Add(New ListViewItem(sp2))
-        sp2(0) = "99.7%" : sp2(1) = Int((zzz(3) + 3 * zzz(1)) + 0.5).ToString : sp2(2) = Int((zzz(3) - 3 * zzz(1)) + 0.5).ToString
+        sp2(0) = "99.7%" : sp2(1) = Int((stats(3) + 3 * stats(1)) + 0.5).ToString : sp2(2) = Int((stats(3) - 3 * stats(1)) + 0.5).ToString
         ListView2.Items.Add(New ListViewItem(sp2))
         Dim header
         For Each header In ListView2.Columns
             header.Width = -2
         Next
-        Label5.Text = "Ave: " & Int(zzz(0) + 0.5).ToString & " σ: " & Int(zzz(1) + 0.5).ToString & " N: " & zzz(2).ToString
-        Label4.Text = "銘柄：" & sp(0).ToString
+        Label5.Text = "Ave: " & Int(stats(0) + 0.5).ToString & " σ: " & Int(stats(1) + 0.5).ToString & " N: " & stats(2).ToString
+        Label4.Text = "銘柄：" & sp(0)
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
