@@ -66,10 +66,10 @@ Public Class StockOne3
                                     tn2.Nodes.Add(s(0) + " " + s(1))
                                     str = ""
 
-                                    dt_setsumei.Add(s(0).ToString) '変数
+                                    dt_setsumei.Add(s(0)) '変数
                                     ' sub2 keeps its leading tab, so the second title line reads
                                     ' "heading : <tab>subheading".
-                                    dt_setsumei2.Add(s(0).ToString + " " + s(1).ToString + " " + s(2).ToString + Chr(13) + Chr(10) + sub1 + " : " + sub2) '説明文
+                                    dt_setsumei2.Add(s(0) + " " + s(1) + " " + s(2) + Chr(13) + Chr(10) + sub1 + " : " + sub2) '説明文
                                 ElseIf InStr(str, vbTab) > 1 Then
                                     str = ""
                                 Else
@@ -99,16 +99,16 @@ Public Class StockOne3
 
         ' The list box index is used as a column index. This holds because the list boxes list the
         ' headers in column order, and the Mask column, which they may omit, is last.
-        Dim teiin As Integer = ListBox1.SelectedIndex
-        If teiin = -1 Then Exit Sub
-        Dim wk As String = ListView1.Items(0).SubItems(teiin).Text
+        Dim col As Integer = ListBox1.SelectedIndex
+        If col = -1 Then Exit Sub
+        Dim wk As String = ListView1.Items(0).SubItems(col).Text
         ' A column counts as chartable when its first non-"-" value parses as Decimal. A column
         ' holding only "-" is rejected.
         If wk = "-" Then
             For i As Integer = 1 To ListView1.Items.Count - 1
-                If ListView1.Items(i).SubItems(teiin).Text = "-" Then
+                If ListView1.Items(i).SubItems(col).Text = "-" Then
                 Else
-                    wk = ListView1.Items(i).SubItems(teiin).Text
+                    wk = ListView1.Items(i).SubItems(col).Text
                     Exit For
                 End If
             Next
@@ -126,9 +126,6 @@ Public Class StockOne3
         result = Chart1.HitTest(e.X, e.Y)
 
         If result.ChartElementType = ChartElementType.DataPoint Then
-            Dim dp As DataPoint = result.Series.Points(result.PointIndex)
-            Dim XX As Single = dp.YValues(0)
-
             Dim al As Integer = result.PointIndex
             ' The blue point's code follows those of the red points in dt_index3.
             If result.Series.Name = "散布図1" Then al = dt_index3.Count - 1
@@ -167,14 +164,14 @@ Public Class StockOne3
 
         Dim wk4 As Decimal
 
-        Dim teiin As Integer = ListBox2.SelectedIndex
-        If teiin = -1 Then Exit Sub
-        Dim wk As String = ListView1.Items(0).SubItems(teiin).Text
+        Dim col As Integer = ListBox2.SelectedIndex
+        If col = -1 Then Exit Sub
+        Dim wk As String = ListView1.Items(0).SubItems(col).Text
         If wk = "-" Then
             For i As Integer = 1 To ListView1.Items.Count - 1
-                If ListView1.Items(i).SubItems(teiin).Text = "-" Then
+                If ListView1.Items(i).SubItems(col).Text = "-" Then
                 Else
-                    wk = ListView1.Items(i).SubItems(teiin).Text
+                    wk = ListView1.Items(i).SubItems(col).Text
                     Exit For
                 End If
             Next
@@ -204,7 +201,7 @@ Public Class StockOne3
         For i As Integer = 0 To Form1.ListBox1.Items.Count - 1
             ' Form1's list items are matched on the text before their first tab.
             Dim qq() As String = Split(Form1.ListBox1.Items(i), vbTab)
-            If qq(0).ToString = scc Then
+            If qq(0) = scc Then
                 Form1.ListBox1.SelectedIndex = i
                 sw = 1
                 Form1.ListBox1_Click(Form1.ListBox1, e)
@@ -221,7 +218,7 @@ Public Class StockOne3
             MsgBox("該当するコードが見つかりませんでした")
         End If
 
-        Clipboard.SetText(scc.ToString)
+        Clipboard.SetText(scc)
 
     End Sub
     ''' <summary>
@@ -342,7 +339,7 @@ Public Class StockOne3
             Dim str As String = LineInput(fno1)
             Dim s() As String = Split(str, vbTab)
             For i As Integer = 0 To s.Length - 1
-                ListView1.Columns.Add(s(i).ToString, 100, HorizontalAlignment.Left)
+                ListView1.Columns.Add(s(i), 100, HorizontalAlignment.Left)
                 ' Here every header, Mask included, goes into both list boxes.
                 ListBox1.Items.Add(s(i))
                 ListBox2.Items.Add(s(i))
@@ -387,7 +384,7 @@ Public Class StockOne3
             Dim str() As String = Split(wk, Chr(13) & Chr(10)) '改行
             Dim str2() As String = Split(str(0), vbTab) 'コラム
             For i As Integer = 0 To str2.Length - 1
-                If str2(i).ToString = "名称" Then
+                If str2(i) = "名称" Then
                     ListView1.Columns.Add(str2(i), 100, HorizontalAlignment.Left)
                     ListBox1.Items.Add(str2(i))
                     ListBox2.Items.Add(str2(i))
@@ -506,8 +503,8 @@ Public Class StockOne3
 
         c = ListView1.Columns.Count
 
-        Dim max_idx As Integer = 0
-        Dim max_sw As Integer = 0
+        Dim sel_idx As Integer = 0
+        Dim sel_sw As Integer = 0
 
         dt_index3.Clear()
 
@@ -551,8 +548,8 @@ Public Class StockOne3
                     ' index maps back to its code.
                     dt_index3.Add(t3)
                     If t3 = r Then
-                        max_idx = i
-                        max_sw = 1
+                        sel_idx = i
+                        sel_sw = 1
                     End If
                 End If
             End If
@@ -576,12 +573,12 @@ Public Class StockOne3
         Chart1.DataSource = ds
 
         '選択された銘柄を強調表示する
-        If Not r = "" And Not max_sw = 0 Then
+        If Not r = "" And Not sel_sw = 0 Then
             ' This series is added after the red one, so the blue point is drawn over it.
             Dim srs2 As Series = Chart1.Series.Add("散布図1")
             dt_index3.Add(r)
-            Dim xx As Single = Single.Parse(ListView1.Items(max_idx).SubItems(ListBox1.SelectedIndex).Text)
-            Dim yy As Single = Single.Parse(ListView1.Items(max_idx).SubItems(ListBox2.SelectedIndex).Text)
+            Dim xx As Single = Single.Parse(ListView1.Items(sel_idx).SubItems(ListBox1.SelectedIndex).Text)
+            Dim yy As Single = Single.Parse(ListView1.Items(sel_idx).SubItems(ListBox2.SelectedIndex).Text)
             With srs2
                 .ChartType = DataVisualization.Charting.SeriesChartType.Point
                 .Points.AddXY(xx, yy)
@@ -704,41 +701,41 @@ Public Class StockOne3
         End If
 
         ' OpenFileDialogクラスのインスタンスを作成
-        Dim svDlg1 As New System.Windows.Forms.OpenFileDialog()
+        Dim openDlg As New System.Windows.Forms.OpenFileDialog()
 
         'ダイアログを表示するフォルダを指定する
-        svDlg1.InitialDirectory = strPath & "\data"
+        openDlg.InitialDirectory = strPath & "\data"
 
         fno1 = FreeFile()
 
         ' [ファイルの種類]に表示される選択肢を指定する
-        svDlg1.Filter = "Master File|*.txt|すべてのファイル(*.*)|*.*"
+        openDlg.Filter = "Master File|*.txt|すべてのファイル(*.*)|*.*"
 
         ' タイトルを設定する
-        svDlg1.Title = "開くファイルを選択してください"
+        openDlg.Title = "開くファイルを選択してください"
 
         '存在しないファイルの名前が指定されたとき警告を表示する
-        svDlg1.CheckFileExists = True
-        svDlg1.CheckPathExists = True
+        openDlg.CheckFileExists = True
+        openDlg.CheckPathExists = True
 
         ' ダイアログを表示する
-        If svDlg1.ShowDialog() = DialogResult.OK Then
+        If openDlg.ShowDialog() = DialogResult.OK Then
             ListView1.Clear()
             ListBox1.Items.Clear()
             ListBox2.Items.Clear()
             errorflag = True
-            FileOpen(fno1, svDlg1.FileName, OpenMode.Input)
+            FileOpen(fno1, openDlg.FileName, OpenMode.Input)
             Dim str As String = LineInput(fno1)
             Dim s() As String = Split(str, vbTab)
             For i As Integer = 0 To s.Length - 1
-                If s(i).ToString = "名称" Then
-                    ListView1.Columns.Add(s(i).ToString, 100, HorizontalAlignment.Left)
+                If s(i) = "名称" Then
+                    ListView1.Columns.Add(s(i), 100, HorizontalAlignment.Left)
                 Else
-                    ListView1.Columns.Add(s(i).ToString, 100, HorizontalAlignment.Right)
+                    ListView1.Columns.Add(s(i), 100, HorizontalAlignment.Right)
                 End If
 
                 ' Mask stays out of the axis lists.
-                If s(i).ToString <> "Mask" Then
+                If s(i) <> "Mask" Then
                     ListBox1.Items.Add(s(i))
                     ListBox2.Items.Add(s(i))
                 End If
@@ -756,7 +753,7 @@ Public Class StockOne3
             Next
         End If
         ' リソースを解放する
-        svDlg1 = Nothing
+        openDlg = Nothing
     End Sub
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
